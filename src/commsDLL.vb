@@ -34,7 +34,7 @@ Friend Module commsDLL
     Declare Ansi Sub COMM_Start_Record Lib "COMM32.dll" ()
     Declare Ansi Sub COMM_Stop_Record Lib "COMM32.dll" ()
     Declare Ansi Sub COMM_Set_Scales Lib "COMM32.dll" (ByVal ch As Short, ByVal newScale_ As Single, ByVal newOffset As Single)
-    Declare Ansi Sub COMM_Output Lib "COMM32.dll" (ByVal c As String)
+    Declare Ansi Sub COMM_Output Lib "COMM32.dll" (<System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal c As String)
     Declare Ansi Function COMM_Is_Connected Lib "COMM32.dll" () As Short
     ''' <summary>
     ''' The StringBuilder needs enough capacity before the call for the native side to write the

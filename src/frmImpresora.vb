@@ -111,7 +111,7 @@ Friend Class frmImpresora
 
         ' The chart is half the page wide when the table is shown and 90% otherwise, and 70% of
         ' the page high.
-        miImage = New Bitmap(PrinterWidth * IIf(tabla, 0.5, 0.9), PrinterHeight * 0.7)
+        miImage = New Bitmap(CInt(PrinterWidth * IIf(tabla, 0.5, 0.9)), CInt(PrinterHeight * 0.7))
         Call frmMain.DefInstance.DrawAll(Nothing, False, -1)
         Call frmMain.DefInstance.DrawAll(miImage, True, -1)
 

@@ -25,7 +25,7 @@ Partial Friend Class frmMain
         mnImportExcel.Visible = False
 		
 		' With Timer at 100.0 here, the first run press accepted by BotonPulsado is at 101.4.
-		ultimo_ensayo = Timer + 1
+		ultimo_ensayo = VB.Timer + 1
 		cargando = True
 		
 		RegisterExtension()
@@ -45,9 +45,9 @@ Partial Friend Class frmMain
 		CargarValores()
 		
 		If passEnabled Then
-			user = PASSWORD.Null
+			user = P_USER.OPE
 		Else
-			user = PASSWORD.USER
+			user = P_USER.ADM
 		End If
 		UpdateMenusAfterPasswordChange()
 		
@@ -67,9 +67,9 @@ Partial Friend Class frmMain
 	
 	Private Sub ReDrawAll()
 		
-		chkSpring.Enabled = modo = SENSORS.FREE
-		chkWidth.Enabled = modo = SENSORS.SPEED_WIDTH Or modo = SENSORS.SPEED_FORCE
-		chkAverage.Enabled = modo = SENSORS.FREE Or modo = SENSORS.SPEED_WIDTH Or modo = SENSORS.SPEED_FORCE
+		chkSpring.Enabled = modo = mode.FP
+		chkWidth.Enabled = modo = mode.FVP Or modo = mode.FV
+		chkAverage.Enabled = modo = mode.FP Or modo = mode.FVP Or modo = mode.FV
 		
 		pv = New System.Drawing.Pen(ColorTranslator.FromOle(dotlines_color))
 		py = New System.Drawing.Pen(ColorTranslator.FromOle(temp_color))
@@ -90,7 +90,7 @@ Partial Friend Class frmMain
 		ToolTip1.SetToolTip(cmdMenu_5, msg(44))
 		ToolTip1.SetToolTip(cmdMenu_6, msg(45))
 		ToolTip1.SetToolTip(cmdConf, msg(47))
-		ToolTip1.SetToolTip(cmdLoadCell, msg(114))
+		ToolTip1.SetToolTip(cmdLoadCell, msg(137))
 		ToolTip1.SetToolTip(cmdMenu_9, msg(55))
 		
 	End Sub
@@ -242,11 +242,11 @@ Partial Friend Class frmMain
 		
 	End Sub
 	
-	Public Sub mnAcerca_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Public Sub mnAcerca_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnAcerca.Click
 		frmAcerca.DefInstance.ShowDialog()
 	End Sub
 	
-	Public Sub mnBorrar_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Public Sub mnBorrar_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnBorrar.Click
 		
 		If total_tests = 0 Then Exit Sub
 		
@@ -261,7 +261,7 @@ Partial Friend Class frmMain
 		Call mnQuitar_Click(mnQuitar, New System.EventArgs())
 	End Sub
 	
-	Public Sub mnGuardarComo_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Public Sub mnGuardarComo_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnGuardarComo.Click
 		
 		If ensayos.Count = 0 Then Exit Sub
 		
@@ -299,7 +299,7 @@ Partial Friend Class frmMain
 		End With
 	End Sub
 	
-	Public Sub mnQuitar_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Public Sub mnQuitar_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnQuitar.Click
 		
 		If total_tests = 0 Then
 			Exit Sub
@@ -337,7 +337,7 @@ Partial Friend Class frmMain
 		ReDrawAll()
 	End Sub
 	
-	Public Sub mnConfiguracion_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Public Sub mnConfiguracion_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnConfiguracion.Click
 		
 		frmConfiguracion_ = New frmConfiguracion
 		
@@ -366,7 +366,7 @@ Partial Friend Class frmMain
 		mnDir_Click(eventSender, eventArgs)
 	End Sub
 	
-	Public Sub mnDir_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Public Sub mnDir_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnDir.Click
 		
 		Dim dialog As System.Windows.Forms.FolderBrowserDialog = New System.Windows.Forms.FolderBrowserDialog
 		dialog.SelectedPath = ruta
@@ -456,7 +456,7 @@ Partial Friend Class frmMain
 		End Select
 	End Sub
 	
-	Public Sub mnRun_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Public Sub mnRun_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnRun.Click
 		
 		BotonPulsado()
 		
@@ -467,8 +467,8 @@ Partial Friend Class frmMain
 		' Presses within 0.4 s of the last accepted one are ignored. The load step sets
 		' ultimo_ensayo to Timer + 1, so a run cannot start until about 1.4 s after the form
 		' loads.
-		If Timer < ultimo_ensayo + 0.4 Then Exit Sub
-		ultimo_ensayo = Timer
+		If VB.Timer < ultimo_ensayo + 0.4 Then Exit Sub
+		ultimo_ensayo = VB.Timer
 		
 		If conectado = 0 And Not n Then
 			n = True
@@ -502,7 +502,7 @@ Partial Friend Class frmMain
 					current_loop = 0
 					Call NextFileName()
 					
-					ultimo_ensayo = Timer
+					ultimo_ensayo = VB.Timer
 					estado.Panels(2).Text = msg(96)
 					
 					If serie Then
@@ -609,7 +609,7 @@ Partial Friend Class frmMain
 		
 	End Sub
 	
-	Public Sub mnImprimir_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Public Sub mnImprimir_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnImprimir.Click
 		
 		Dim frmImpresora_ As New frmImpresora
 		
@@ -619,7 +619,7 @@ Partial Friend Class frmMain
 		
 	End Sub
 	
-	Public Sub mnAbrir_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Public Sub mnAbrir_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnAbrir.Click
 		
 		Dim diag As New System.Windows.Forms.OpenFileDialog
 		
@@ -645,7 +645,7 @@ Salir:
 		
 	End Sub
 	
-	Public Sub mnNuevo_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Public Sub mnNuevo_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnNuevo.Click
 		
 		If Not ComprobarCambios(-1) Then Exit Sub
 		
@@ -669,7 +669,7 @@ Salir:
 		Call ReDrawAll()
 	End Sub
 	
-	Public Sub mnPreview_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Public Sub mnPreview_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnPreview.Click
 		Dim frm As New frmImpresora
 		
 		frm.ShowDialog()
@@ -678,7 +678,7 @@ Salir:
 		Call ReDrawAll()
 	End Sub
 	
-	Public Sub mnSalir_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Public Sub mnSalir_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnSalir.Click
 		Close()
 	End Sub
 	
@@ -712,7 +712,7 @@ Salir:
 		
 		If tiempo > MAX_SEC Then MAX_SEC = tiempo
 		
-		If modo = SENSORS.FREE Then
+		If modo = mode.FP Then
 			If MAX_POS < 0.001 Then MAX_POS = 0.001
 			scaleX = ax / MAX_POS
 			stepX = CalcStep(MAX_POS)
@@ -720,14 +720,14 @@ Salir:
 		
 		If MAX_SEC < 0.1 Then MAX_SEC = 0.1
 		
-		If modo = SENSORS.POSITION Or modo = SENSORS.SPEED Then
+		If modo = mode.FPT Or modo = mode.FVT Then
 			scaleX = ax / MAX_SEC * zoom
 			stepX = CalcStep(MAX_SEC / zoom)
 		End If
 		
 		If MAX_SPEED < 0.1 Then MAX_SPEED = 0.1
 		
-		If modo = SENSORS.SPEED_WIDTH Or modo = SENSORS.SPEED_FORCE Or modo = SENSORS.GENERIC_SPEED Then
+		If modo = mode.FVP Or modo = mode.FV Or modo = mode.PFV Then
 			scaleX = ax / MAX_SPEED
 			stepX = CalcStep(MAX_SPEED)
 			' With stretch on, the first ";"-separated value of cadena_maxspeed replaces MAX_SPEED
@@ -759,14 +759,14 @@ Salir:
 		scale_temp = ay / MAX_TEMP * 0.9
 		step_temp = CalcStep(MAX_TEMP)
 		
-		If modo = SENSORS.POSITION Then
+		If modo = mode.FPT Then
 			If MAX_POS = 0 And Average Then Exit Sub
 			If MAX_POS < 0.001 Then MAX_POS = 0.001
 			scale_pos = ay / MAX_POS * 0.9
 			step_pos = CalcStep(MAX_POS)
 		End If
 		
-		If modo = SENSORS.SPEED Then
+		If modo = mode.FVT Then
 			If MAX_SPEED < 0.001 Then MAX_SPEED = 0.001
 			scale_pos = ay / MAX_SPEED * 0.9
 			step_pos = CalcStep(MAX_SPEED)
@@ -780,14 +780,14 @@ Salir:
 	
 	Private Function AverageLoops() As Boolean
 		
-		Return chkAverageLoops.Checked And (modo = SENSORS.SPEED_WIDTH Or modo = SENSORS.SPEED_FORCE)
+		Return chkAverageLoops.Checked And (modo = mode.FVP Or modo = mode.FV)
 		
 	End Function
 	
 	Private Function should_I_do_Average() As Boolean
 		
 		' Averaging never applies in POSITION or SPEED mode, whatever the checkboxes say.
-		Return (Average Or AverageLoops()) And modo <> SENSORS.POSITION And modo <> SENSORS.SPEED
+		Return (Average Or AverageLoops()) And modo <> mode.FPT And modo <> mode.FVT
 		
 	End Function
 End Class

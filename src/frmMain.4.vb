@@ -7,43 +7,6 @@ Imports VB = Microsoft.VisualBasic
 Partial Friend Class frmMain
 	Inherits System.Windows.Forms.Form
 
-#Region "Código generado por el Diseñador de Windows Forms "
-	Friend WithEvents optX_FP As System.Windows.Forms.RadioButton
-	Friend WithEvents optX_FVP As System.Windows.Forms.RadioButton
-	Friend WithEvents optX_FV As System.Windows.Forms.RadioButton
-	Friend WithEvents optX_FPT As System.Windows.Forms.RadioButton
-	Friend WithEvents optX_FVT As System.Windows.Forms.RadioButton
-	Friend WithEvents estado As System.Windows.Forms.StatusBar
-	Friend WithEvents chkAverage As System.Windows.Forms.CheckBox
-	Friend WithEvents grd As System.Windows.Forms.DataGridView
-	Friend WithEvents chkWidth As System.Windows.Forms.CheckBox
-	Friend WithEvents chkThermocouple As System.Windows.Forms.CheckBox
-	Friend WithEvents chkSpring As System.Windows.Forms.CheckBox
-	Friend WithEvents chkCompensate As System.Windows.Forms.CheckBox
-	Friend WithEvents chkInvert As System.Windows.Forms.CheckBox
-	Friend WithEvents cmdUsers As System.Windows.Forms.Button
-	Friend WithEvents mnMultiColor As System.Windows.Forms.MenuItem
-	Friend WithEvents chkMulticolor As System.Windows.Forms.CheckBox
-#End Region
-
-	Public Ften As Single
-	Public Fcom As Single
-
-	Public MAX_SPEED As Single
-	Public MAX_SEC As Single
-	Public MAX_FORCE As Single
-
-	Public tc_filter As Integer
-
-	Dim ruta As String
-	Dim nombre_antiguo As String
-
-	Dim spring_offsets() As Single
-	Dim spring_slopes() As Single
-
-	Private n As Boolean
-	Private r As Integer
-
 	Private Overloads Function Cabecera() As String
 		Dim row As DataGridViewRow = grd.Rows(current_test)
 
@@ -345,23 +308,23 @@ ErrorAtributos:
 
 		If valor = "FP" Then
 			optX_FP.Checked = True
-			modo = modoPlot.FP
+			modo = mode.FP
 		End If
 		If valor = "FVP" Then
 			optX_FVP.Checked = True
-			modo = modoPlot.FVP
+			modo = mode.FVP
 		End If
 		If valor = "FV" Then
 			optX_FV.Checked = True
-			modo = modoPlot.FV
+			modo = mode.FV
 		End If
 		If valor = "FPT" Then
 			optX_FPT.Checked = True
-			modo = modoPlot.FPT
+			modo = mode.FPT
 		End If
 		If valor = "FVT" Then
 			optX_FVT.Checked = True
-			modo = modoPlot.FVT
+			modo = mode.FVT
 		End If
 
 		chkAverage.Checked = (Val(GetSetting("ShockAnalyzer20", "main", "average", CStr(0))) <> 0)

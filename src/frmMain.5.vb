@@ -314,7 +314,7 @@ Partial Friend Class frmMain
         Try
             ' If the DLL is missing, conectado keeps its previous value and SetDataScales is
             ' skipped.
-            conectado = COMM_Open_Connection(puerto)
+            conectado = commsDLL.COMM_Open_Connection(puerto)
             SetDataScales()
         Catch exc As System.DllNotFoundException
 
@@ -338,11 +338,11 @@ Partial Friend Class frmMain
 
     End Function
     Private Sub Cambiar_dir(ByRef dir_Renamed As String)
-        ' The first pass tries the given folder (C:\TMP\ if it is empty). If ChDir fails, the
-        ' error is shown and the second pass falls back to C:\TMP\. If both fail, ruta ends up as
+        ' The first pass tries the given folder (the system's temporary folder if it is empty). If
+        ' ChDir fails, the error is shown and the second pass falls back to it. If both fail, ruta ends up as
         ' "".
         For aux As Short = 1 To 2
-            If dir_Renamed = "" Then dir_Renamed = "C:\TMP\"
+            If dir_Renamed = "" Then dir_Renamed = System.IO.Path.GetTempPath()
 
             On Error Resume Next
             ' MkDir fails when the folder already exists, so its error is ignored.
@@ -391,12 +391,12 @@ Partial Friend Class frmMain
     Private Sub cmdMenu_7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdConf.Click
         mnConfiguracion_Click(mnConfiguracion, New System.EventArgs())
     End Sub
-    Private Sub cmdMenu_8_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub cmdMenu_8_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdLoadCell.Click
         Dim f As New frmLoadCell
         f.ShowDialog()
         SetDataScales()
     End Sub
-    Private Sub cmdMenu_9_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub cmdMenu_9_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdMenu_9.Click
         mnAcerca_Click(mnAcerca, New System.EventArgs())
     End Sub
 

@@ -394,12 +394,12 @@ Partial Friend Class frmMain
     End Sub
 
 
-    Private Sub optX_FVT_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub optX_FVT_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optX_FVT.Click
         optX_Click()
     End Sub
 
 
-    Private Sub optX_FPT_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub optX_FPT_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optX_FPT.Click
         optX_Click()
     End Sub
 
@@ -409,7 +409,7 @@ Partial Friend Class frmMain
         optX_Click()
     End Sub
 
-    Private Sub optX_PFV_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub optX_PFV_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optX_PFV.Click
         optX_Click()
     End Sub
 
@@ -424,23 +424,23 @@ Partial Friend Class frmMain
         End If
     End Sub
 
-    Private Sub grd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub grd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles grd.KeyDown
         Select Case e.KeyCode
             Case System.Windows.Forms.Keys.Delete
                 mnBorrar_Click(mnBorrar, New System.EventArgs())
         End Select
     End Sub
 
-    Private Sub pmRemove_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub pmRemove_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pmRemove.Click
         current_test = grd.CurrentRow.Index
         Remove_Test()
     End Sub
 
-    Private Sub pmDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub pmDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pmDelete.Click
         mnBorrar_Click(mnBorrar, New System.EventArgs())
     End Sub
 
-    Private Sub pmSpring_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub pmSpring_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pmSpring.Click
         spring_offsets(current_test) = latest_spring_offset 
         spring_slopes(current_test) = latest_spring_slope 
         grd.Rows(current_test).Cells("spring_offset").Value = Str(ToUserUnits(latest_spring_offset, UT.FORCE))
@@ -452,7 +452,7 @@ Partial Friend Class frmMain
 
     End Sub
 
-    Private Sub mnAuto_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnAuto_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnAuto.Click
         fauto = New frmAuto()
         fauto.ShowDialog()
         fauto = Nothing
@@ -520,7 +520,7 @@ Partial Friend Class frmMain
         lblCursor.Visible = False
     End Sub
 
-    Private Sub mnLoadCell_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnLoadCell_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnLoadCell.Click
         Dim flc As New frmLoadCell
         flc.ShowDialog()
         SetDataScales()
@@ -528,7 +528,7 @@ Partial Friend Class frmMain
 
     Private Sub frmMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
 
-        If Not Me.Visible Then Exit Sub
+        If Not Me.Visible Or pv Is Nothing Then Exit Sub
         If curva.Width = 0 Or curva.Height = 0 Then Exit Sub
         ' Set the various form areas according to the
         ' overall size of the main form
@@ -545,7 +545,7 @@ Partial Friend Class frmMain
 
     End Sub
 
-    Private Sub chkAverage_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub chkAverage_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkAverage.CheckedChanged
 
         Average = chkAverage.Checked
         If cargando Then Exit Sub
@@ -553,12 +553,12 @@ Partial Friend Class frmMain
 
     End Sub
 
-    Private Sub chkAverageLoops_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub chkAverageLoops_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkAverageLoops.CheckedChanged
         If cargando Then Exit Sub
         optX_Click()
     End Sub
 
-    Private Sub grd_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub grd_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grd.CellClick
         If cargando Then Exit Sub
         If e.ColumnIndex > 0 AndAlso grd.Columns(e.ColumnIndex).Name = "view_speed" Then
         ElseIf e.ColumnIndex < 0 Then
@@ -578,7 +578,7 @@ Partial Friend Class frmMain
 
     End Sub
 
-    Private Sub grd_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub grd_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grd.CellEnter
         If cargando Then Exit Sub
         If e.ColumnIndex < 0 Then Exit Sub
         ' Leaving cambios False on non-comment cells means only edits made after entering the cell
@@ -588,7 +588,7 @@ Partial Friend Class frmMain
         End If
     End Sub
 
-    Private Sub grd_CellMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs)
+    Private Sub grd_CellMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles grd.CellMouseUp
         If cargando Then Exit Sub
         If e.ColumnIndex < 0 Then Exit Sub
         grd_rowindex = e.RowIndex
@@ -598,7 +598,7 @@ Partial Friend Class frmMain
         End If
     End Sub
 
-    Private Sub grd_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub grd_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grd.CellValidated
         Dim vl As String
 
         If cargando Then Exit Sub
@@ -620,7 +620,7 @@ Partial Friend Class frmMain
         End If
     End Sub
 
-    Private Sub grd_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub grd_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grd.CellValueChanged
         If cargando Then Exit Sub
         cambios = True
         If e.RowIndex < 0 Then
@@ -628,7 +628,7 @@ Partial Friend Class frmMain
         End If
     End Sub
 
-    Private Sub grd_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub grd_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grd.MouseUp
         Dim pos As DataGridView.HitTestInfo
         If e.Button = Windows.Forms.MouseButtons.Right Then
             ' A negative row index means the header was clicked, which opens the column chooser
@@ -667,7 +667,7 @@ Partial Friend Class frmMain
 
     End Sub
 
-    Private Sub popup2_ItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub popup2_ItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles popup2.ItemClicked
         Dim col As Windows.Forms.DataGridViewColumn
         col = grd.Columns(e.ClickedItem.Name)
         If col.Visible Then
@@ -679,14 +679,14 @@ Partial Friend Class frmMain
 
     End Sub
 
-    Private Sub grd_UserDeletedRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowEventArgs)
+    Private Sub grd_UserDeletedRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowEventArgs) Handles grd.UserDeletedRow
         total_tests = grd.Rows.Count
         ReDrawAll()
         cambiar_colores()
 
     End Sub
 
-    Private Sub grd_UserDeletingRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowCancelEventArgs)
+    Private Sub grd_UserDeletingRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowCancelEventArgs) Handles grd.UserDeletingRow
         current_test = e.Row.Index
         ' ensayos is addressed from 1 here, while grid rows start at 0.
         ensayos.Remove(current_test + 1)
@@ -714,7 +714,7 @@ Partial Friend Class frmMain
         End With
     End Sub
 
-    Private Sub chkWidth_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub chkWidth_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkWidth.CheckedChanged
 
         stretch = chkWidth.Checked
         If cargando Then Exit Sub
@@ -726,7 +726,7 @@ Partial Friend Class frmMain
         frmMain_Resize(sender, e)
     End Sub
 
-    Private Sub chkThermocouple_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub chkThermocouple_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkThermocouple.Click
         ReDrawAll()
     End Sub
 
@@ -760,7 +760,7 @@ Partial Friend Class frmMain
     End Sub
 
 
-    Private Sub chkSpring_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub chkSpring_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkSpring.CheckedChanged
         ReDrawAll()
     End Sub
 

@@ -265,7 +265,12 @@ Partial Friend Class frmMain
     Private last_tick_pos As Single
     Private last_ag As Single
     Private FIFO_samples As Long
-    Private Sub tmrReadCommData_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private ag As Single
+    Private aForce_pico As Single
+    Private aForce_pico_min As Single
+    ' Milliseconds between samples.
+    Private Const delta_time As Double = INTERVAL * 1000
+    Private Sub tmrReadCommData_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tmrReadCommData.Tick
         Dim j As Single
         Dim aux_long As Long
 
@@ -287,6 +292,7 @@ Partial Friend Class frmMain
             'GET ALL CHANNELS
             For i = 2 To 0 Step -1
                 If i = 0 Then aux_long = 1 Else aux_long = 0
+                ch_raw(i) = commsDLL.COMM_Get_CH_Raw(i)
                 j = commsDLL.COMM_Get_CH_Value(i, aux_long)
                 If i = 2 Then If IR_com(0) > 0 Then j = ExtComms.COMM_Get_CH_Value(ExtComms.COMMS_ENUM.COMM_IR0, 0)
 
@@ -630,7 +636,7 @@ err1:
             ' READONLY disables editing and running. SPRINGTEST allows tests but not
             ' configuration, load cell or zeroing. TECHNICIAN enables everything. Any other user
             ' value leaves the controls unchanged.
-            Case USER_ENUM.READONLY
+            Case P_USER.OPE
                 mnConfiguracion.Enabled = False
                 mnLoadCell.Enabled = False
 
@@ -651,7 +657,7 @@ err1:
 
                 frmData.DefInstance.txtSpringSlope.Enabled = False
                 frmData.DefInstance.txtSpringOffset.Enabled = False
-            Case USER_ENUM.SPRINGTEST
+            Case P_USER.ENG
                 mnConfiguracion.Enabled = False
                 mnLoadCell.Enabled = False
 
@@ -671,7 +677,7 @@ err1:
                 frmData.DefInstance.cmdSpringTest.Enabled = True
                 frmData.DefInstance.txtSpringSlope.Enabled = True
                 frmData.DefInstance.txtSpringOffset.Enabled = True
-            Case USER_ENUM.TECHNICIAN
+            Case P_USER.ADM
                 mnConfiguracion.Enabled = True
                 mnLoadCell.Enabled = True
                 cmdConf.Enabled = True

@@ -30,6 +30,10 @@ Module modulo
   Public Const CMD_LC_ZERO = 218
   Public Const CMD_LC_SCALE = 219
 
+  Public Enum COMMANDS
+    SALIR = 250
+  End Enum
+
 #End Region
 
 #Region "Variables for VB"
@@ -218,6 +222,7 @@ Module modulo
   Public Enum PEAK_MAX_TYPE
     PM_MAXIMUM
     PM_TURN
+    PK_OFF
   End Enum
 
   Public Enum UT
@@ -439,8 +444,8 @@ Module modulo
           s = msg(s)
           parse(s, s1, "~")
           If s <> "" Then c.Text = s
-          ' The form passed in must expose a ToolTip member.
-          If s1 <> "" Then f.ToolTip.SetToolTip(c, s1)
+          ' The form passed in must expose a public ToolTip1 member.
+          If s1 <> "" Then CObj(f).ToolTip1.SetToolTip(c, s1)
           On Error GoTo 0
         End If
         If Not (c.Controls Is Nothing) Then

@@ -1,0 +1,21 @@
+#!/usr/bin/env bash
+# Builds the program, its native stand-ins and the tests, then runs the tests under Mono inside
+# Xvfb, with settings kept in a fresh HOME so runs don't share state.
+set -e
+cd "$(dirname "$0")"
+dotnet build tests/ShockAnalyzer.Tests -nologo -v q
+out=tests/ShockAnalyzer.Tests/bin/Debug/net48
+export HOME=$(mktemp -d) MONO_IOMAP=all
+if [ -z "$DISPLAY" ]; then
+  Xvfb :97 -screen 0 1280x1024x24 >/dev/null 2>&1 & xvfb=$!
+  trap 'kill $xvfb' EXIT
+  export DISPLAY=:97
+  sleep 1
+fi
+cd "$out"
+set +e
+mono xunit.console.exe ShockAnalyzer.Tests.dll -noappdomain -parallel none "$@" | tee "$HOME/xunit.log"
+rc=${PIPESTATUS[0]}
+sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/\1 \2 \3 \4/p' "$HOME/xunit.log" |
+  { read t e f s; echo "$((t - e - f - s)) passed, $((e + f)) failed, $s skipped"; }
+exit $rc

@@ -6,6 +6,8 @@ cd "$(dirname "$0")"
 dotnet build tests/ShockAnalyzer.Tests -nologo -v q
 out=tests/ShockAnalyzer.Tests/bin/Debug/net48
 export HOME=$(mktemp -d) MONO_IOMAP=all
+export TMPDIR=$HOME/tmp
+mkdir -p "$TMPDIR"
 if [ -z "$DISPLAY" ]; then
   Xvfb :97 -screen 0 1280x1024x24 >/dev/null 2>&1 & xvfb=$!
   trap 'kill $xvfb' EXIT

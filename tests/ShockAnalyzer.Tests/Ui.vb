@@ -67,7 +67,7 @@ Public Module Ui
             For Each h In handlers.ToList()
                 If h.Key(f) Then
                     handlers.Remove(h)
-                    h.Value(f)
+                    h.Value.Invoke(f)
                 End If
             Next
         Next
@@ -91,6 +91,14 @@ Public Module Ui
             Thread.Sleep(10)
         End While
         Return cond()
+    End Function
+
+    ''' <summary>The main window, shown and connected to the device stand-in (started if needed).</summary>
+    Public Function MainWindow() As frmMain
+        Dim f = frmMain.DefInstance
+        If Not f.Visible Then f.Show()
+        Assert.True(WaitFor(Function() f.estado.Panels(3).Text = msg(61)), "not connected")
+        Return f
     End Function
 
     Public Sub Pump(ByVal ms As Integer)

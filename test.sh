@@ -8,6 +8,10 @@ out=tests/ShockAnalyzer.Tests/bin/Debug/net48
 export HOME=$(mktemp -d) MONO_IOMAP=all
 export TMPDIR=$HOME/tmp
 mkdir -p "$TMPDIR"
+# The host's printer: CUPS with a CUPS-PDF queue as the default (README, "Printing").
+{ lpstat -r | grep -q "scheduler is running" || cupsd
+  lpstat -d | grep -q ": PDF$" || { lpadmin -p PDF -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd -E && lpadmin -d PDF; }
+} 2>/dev/null || echo "no CUPS-PDF printer: print tests will fail" >&2
 if [ -z "$DISPLAY" ]; then
   Xvfb :97 -screen 0 1280x1024x24 >/dev/null 2>&1 & xvfb=$!
   trap 'kill $xvfb' EXIT

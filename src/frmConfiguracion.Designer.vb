@@ -164,6 +164,7 @@ Partial Class frmConfiguracion
         Me.tabDyno.Padding = New System.Windows.Forms.Padding(3)
         Me.tabDyno.Size = New System.Drawing.Size(436, 274)
         Me.tabDyno.TabIndex = 1
+        Me.tabDyno.Tag = "37"
         Me.tabDyno.Text = "Dynamometer"
         Me.tabDyno.UseVisualStyleBackColor = True
         '
@@ -385,6 +386,7 @@ Partial Class frmConfiguracion
         Me.lblSensorLength.Location = New System.Drawing.Point(12, 95)
         Me.lblSensorLength.Name = "lblSensorLength"
         Me.lblSensorLength.TabIndex = 6
+        Me.lblSensorLength.Tag = "8"
         Me.lblSensorLength.Text = "Sensor length"
         '
         'txtSensorLength
@@ -706,6 +708,7 @@ Partial Class frmConfiguracion
         Me.lblLiveForce.Location = New System.Drawing.Point(155, 22)
         Me.lblLiveForce.Name = "lblLiveForce"
         Me.lblLiveForce.TabIndex = 2
+        Me.lblLiveForce.Tag = "57"
         Me.lblLiveForce.Text = "Force"
         '
         'lblForceValue

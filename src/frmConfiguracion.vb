@@ -77,9 +77,11 @@ Public Class frmConfiguracion
     End Sub
 
     ''' <summary>
-    ''' Val() of the text kept within min..max, so a wrong number typed cannot break the program.
+    ''' Val() of the text kept within min..max, so a wrong number typed cannot break the program;
+    ''' text that is no number keeps the value the setting had.
     ''' </summary>
-    Private Function Numero(ByVal t As TextBox, ByVal min As Double, ByVal max As Double) As Double
+    Private Function Numero(ByVal t As TextBox, ByVal min As Double, ByVal max As Double, ByVal actual As Double) As Double
+        If Not IsNumeric(t.Text) Then Return actual
         Numero = Math.Min(Math.Max(Val(t.Text), min), max)
     End Function
 
@@ -91,7 +93,7 @@ Public Class frmConfiguracion
         unitsForce = cmbUnitsForce.SelectedIndex
         unitsVel = cmbUnitsVel.SelectedIndex
         unitsTemp = cmbUnitsTemp.SelectedIndex
-        maxLengthTime = Numero(txtMaxLength, 1, 3600)
+        maxLengthTime = Numero(txtMaxLength, 1, 3600, maxLengthTime)
         autosave = IIf(chkAutosave.Checked, 1, 0)
         single_test = IIf(chkSingleTest.Checked, 1, 0)
         enable_change_dir = IIf(chkChangeDir.Checked, 1, 0)
@@ -101,23 +103,23 @@ Public Class frmConfiguracion
         End If
 
         dyno_name = txtDynoName.Text
-        sensor_length = Numero(txtSensorLength, 1, Short.MaxValue)
-        ch_scale(0) = Val(txtScale0.Text)
-        ch_scale(1) = Val(txtScale1.Text)
-        ch_max(0) = Val(txtMax0.Text)
+        sensor_length = Numero(txtSensorLength, 1, Short.MaxValue, sensor_length)
+        ch_scale(0) = Numero(txtScale0, Single.MinValue, Single.MaxValue, ch_scale(0))
+        ch_scale(1) = Numero(txtScale1, Single.MinValue, Single.MaxValue, ch_scale(1))
+        ch_max(0) = Numero(txtMax0, Single.MinValue, Single.MaxValue, ch_max(0))
         ' Converted with the units the field was shown in; the caller applies new units afterwards.
-        vfd_maxspeed_ms = Math.Min(Math.Max(ToSystemUnits(Val(txtVfdMax.Text), UT.VEL), 1), 1000000)
-        min_PWM = Numero(txtMinPWM, 0, commsDLL.MAX_PWM)
+        vfd_maxspeed_ms = Math.Min(Math.Max(ToSystemUnits(Numero(txtVfdMax, 0, Single.MaxValue, ToUserUnits(vfd_maxspeed_ms, UT.VEL)), UT.VEL), 1), 1000000)
+        min_PWM = Numero(txtMinPWM, 0, commsDLL.MAX_PWM, min_PWM)
         closed_loop = chkClosedLoop.Checked
 
-        filter_size = Numero(txtFilterSize, 0, 50)
-        load_cell_delay = Numero(txtLoadCellDelay, 0, 50)
-        thr_filter = Numero(txtThrFilter, 0, MAX_FILTER)
-        average_interp = Numero(txtAverageInterp, 4, Short.MaxValue)
-        loop_peak_threshold = Val(txtLoopThreshold.Text)
-        frmMain.DefInstance.tc_filter = Numero(txtTcFilter, 0, 100000)
+        filter_size = Numero(txtFilterSize, 0, 50, filter_size)
+        load_cell_delay = Numero(txtLoadCellDelay, 0, 50, load_cell_delay)
+        thr_filter = Numero(txtThrFilter, 0, MAX_FILTER, thr_filter)
+        average_interp = Numero(txtAverageInterp, 4, Short.MaxValue, average_interp)
+        loop_peak_threshold = Numero(txtLoopThreshold, Single.MinValue, Single.MaxValue, loop_peak_threshold)
+        frmMain.DefInstance.tc_filter = Numero(txtTcFilter, 0, 100000, frmMain.DefInstance.tc_filter)
 
-        thickness = Numero(txtThickness, 1, 50)
+        thickness = Numero(txtThickness, 1, 50, thickness)
         show_zero_point_PFV = IIf(chkZeroPoint.Checked, 1, 0)
         show_circles_PFV = IIf(chkCircles.Checked, 1, 0)
         report_type = cmbReportType.SelectedIndex
@@ -126,14 +128,14 @@ Public Class frmConfiguracion
         tabla = IIf(chkTable.Checked, 1, 0)
 
         ' The main window reopens the dynamometer port when it changes.
-        nuevo_puerto = Numero(txtPort, 0, 255)
+        nuevo_puerto = Numero(txtPort, 0, 255, puerto)
         If nuevo_puerto <> puerto Then
             commsDLL.COMM_Close_Connection()
             frmMain.DefInstance.OpenPort(nuevo_puerto)
         End If
 
         ' With an IR module port set, the temperature is read from it instead of channel 2.
-        nuevo_ir = Numero(txtIRPort, 0, 255)
+        nuevo_ir = Numero(txtIRPort, 0, 255, ExtComms.IR_com(0))
         If nuevo_ir <> ExtComms.IR_com(0) Then
             ExtComms.COMM_Close_Connection(ExtComms.COMMS_ENUM.COMM_IR0)
             ExtComms.IR_com(0) = nuevo_ir

@@ -234,7 +234,8 @@ Friend Class frmData
         End If
     End Sub
 	
-	Private Sub frmData_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
+	' Showing or hiding the dialog runs this too, since without a window manager no Activated is raised.
+	Private Sub frmData_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated, MyBase.VisibleChanged
 		lblFreq.Visible = True
 		txtSpeed.Visible = True
 		lblSpeedUnit2.Visible = True
@@ -488,7 +489,8 @@ Friend Class frmData
 		End If
 	End Sub
 	
-    Private Sub grd_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grd.CellValidated
+    ' Mono raises CellValidated before an edited value is committed, so the end of each edit saves too.
+    Private Sub grd_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grd.CellValidated, grd.CellEndEdit
         If cargando Then Exit Sub
         UpdateTestSequence()
 		If cmbProfiles.Items.Count > 0 And selected >= 0 Then
@@ -505,6 +507,8 @@ Friend Class frmData
 		tmp = GetSetting("ShockAnalyzer20", "profiles", "number", 0)
 		selected = GetSetting("ShockAnalyzer20", "profiles", "selected", 0)
 		cmbProfiles.Items.Clear()
+		' Mono loads the dialog again at every showing, so the sequences are read afresh too.
+		profiles.Clear()
 		For cont = 0 To tmp - 1
 			txt = GetSetting("ShockAnalyzer20", "profiles", "profile_" & cont, "")
 			' parse takes the name out of "name|sequence" first, and what remains is kept as the
@@ -612,7 +616,8 @@ Friend Class frmData
     End Sub
 
 
-	Private Sub grdFeatures_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdFeatures.CellValidated
+	' As for grd, the end of each edit saves too.
+	Private Sub grdFeatures_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdFeatures.CellValidated, grdFeatures.CellEndEdit
 		If cargando Then Exit Sub
 		SaveFeatures()
 	End Sub

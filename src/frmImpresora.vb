@@ -93,7 +93,7 @@ Friend Class frmImpresora
         ' page and then printing goes on.
         If logo Then
             On Error Resume Next
-            picImp = Image.FromFile(appdir & "\logo.gif")
+            picImp = Image.FromFile(IO.Path.Combine(appdir, "logo.gif"))
             If Err.Number Then
                 MsgBox(Err.Description, MsgBoxStyle.OKOnly + MsgBoxStyle.Exclamation)
             End If
@@ -152,7 +152,7 @@ Friend Class frmImpresora
 
         If logo Then
             On Error Resume Next
-            picImp = Image.FromFile(appdir & "\logo.gif")
+            picImp = Image.FromFile(IO.Path.Combine(appdir, "logo.gif"))
             If Err.Number Then
                 MsgBox(Err.Description, MsgBoxStyle.OKOnly + MsgBoxStyle.Exclamation)
             End If
@@ -476,7 +476,8 @@ Friend Class frmImpresora
             Exit Sub
         End If
         ppv.Document = doc
-
+        ' Mono's preview leaves its preview controller on the document; print to the printer.
+        doc.PrintController = New System.Drawing.Printing.StandardPrintController
         ppv.Document.Print()
 
     End Sub
@@ -540,9 +541,10 @@ Friend Class frmImpresora
     Dim k As Boolean
 
 
-    Private Sub frmImpresora_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
-        ' The document is attached only on the first activation. Attaching it builds the preview,
-        ' and the factor 1 call just fills in the zoom label.
+    Private Sub frmImpresora_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated, MyBase.Shown
+        ' The document is attached only on the first activation, or on showing, since without a
+        ' window manager no Activated is raised. Attaching it builds the preview, and the factor 1
+        ' call just fills in the zoom label.
         If k Then Exit Sub
         k = True
         ppv.Document = doc

@@ -94,6 +94,7 @@ Partial Class frmLoadCell
         Me.lblForce.Name = "lblForce"
         Me.lblForce.Size = New System.Drawing.Size(34, 13)
         Me.lblForce.TabIndex = 6
+        Me.lblForce.Tag = "57"
         Me.lblForce.Text = "Force"
         '
         'lblForceValue

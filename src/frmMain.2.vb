@@ -255,7 +255,7 @@ Partial Friend Class frmMain
 		On Error Resume Next
 		' Only the file named in the grid, in the current directory, is deleted. A missing file is
 		' ignored and the row is still removed.
-		Kill(grd.Item("name", current_test).Value & ".shkx")
+		Kill(grd.CurrentRow.Cells("name").Value & ".shkx")
 		On Error GoTo 0
 		
 		Call mnQuitar_Click(mnQuitar, New System.EventArgs())
@@ -282,7 +282,7 @@ Partial Friend Class frmMain
 			If Err.Number Then Exit Sub
 			If .FileName = "" Then Exit Sub
 			On Error GoTo 0
-			nombre = .FileName
+			nombre = Replace(.FileName, "/", "\")
 			' Only the bare name is kept. For example, "C:\tests\a1.shkx" becomes "a1".
 			While InStr(nombre, "\")
 				com = InStr(nombre, "\")
@@ -357,9 +357,9 @@ Partial Friend Class frmMain
 		SetUnitConstants()
 		LoadGrid()
 		
-		ReDrawAll()
-		
 		CargarValores()
+		
+		ReDrawAll()
 	End Sub
 	
 	Public Sub mnDir_Popup(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
@@ -484,6 +484,8 @@ Partial Friend Class frmMain
 					Call .Empezar()
 				Else
 					Call .ShowDialog()
+					' Mono enables this window again only when a dialog closes, and this one is hidden.
+					Me.Enabled = True
 					
 					If .abortar Then Exit Sub
 					
@@ -571,6 +573,8 @@ Partial Friend Class frmMain
 		nombre_antiguo = ""
 		current_test = total_tests - 1
 		
+		test_length = counter
+		AnalizarMaxMinTest()
 		' The finished test is always the last grid row, so values are written to row total_tests
 		' - 1.
 		With (grd.Rows.Item(current_test))
@@ -585,8 +589,6 @@ Partial Friend Class frmMain
 			.Cells.Item("Lmin").Value = Str(min_position)
 			
 		End With
-		
-		test_length = counter
 		
 		Call Update_Test_at_Collection()
 		
@@ -617,6 +619,7 @@ Partial Friend Class frmMain
 		
 		frmImpresora_ = Nothing
 		
+		Call ReDrawAll()
 	End Sub
 	
 	Public Sub mnAbrir_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnAbrir.Click

@@ -39,7 +39,7 @@ Partial Friend Class frmMain
             g.Clear(ColorTranslator.FromOle(background_color))
         End If
         If dibujar Then
-            If Me.grd.Rows.Count > 0 And current_test >= 0 Then cadena_maxspeed = CStr(grd.Item("vmax", current_test).Value)
+            If Me.grd.Rows.Count > 0 And current_test >= 0 Then cadena_maxspeed = CStr(grd.Item("Vmax", current_test).Value)
             Me.CalcScales()
         End If
         ' A zero scaleX would make the For step below zero, and the loop would never end.
@@ -364,7 +364,7 @@ Partial Friend Class frmMain
         camino2 = filename
         Do
             ' Finds the last backslash. camino becomes the folder and camino2 the bare file name.
-            busca = InStr(busca + 1, filename, "\")
+            busca = InStr(busca + 1, Replace(filename, "/", "\"), "\")
             If busca > 0 Then camino = VB.Left(filename, busca - 1) : camino2 = Mid(filename, busca + 1)
         Loop Until busca = 0
         If camino <> "" And enable_change_dir Then Me.Cambiar_dir(camino)
@@ -424,7 +424,7 @@ Partial Friend Class frmMain
             ' Data is stored channel by channel: all test_length samples of channel 0, then
             ' channel 1, then channel 2. A short file leaves the remaining cells as they were.
             For counter = 0 To test_length - 1
-                If EOF(1) Then Exit For
+                If Loc(1) + 4 > LOF(1) Then Exit For
                 FileGet(1, canal(counter, row_))
             Next
             row_ += 1

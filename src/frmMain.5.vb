@@ -164,7 +164,7 @@ Partial Friend Class frmMain
         test_spring_offset = spring_offsets(current_test)
         test_spring_slope = spring_slopes(current_test)
         If dibujar Then
-            cadena_maxspeed = CStr(grd.Item("vmax", current_test).Value)
+            cadena_maxspeed = CStr(grd.Item("Vmax", current_test).Value)
         Else
             cadena_maxspeed = ""
             cadena_maxforce = ""

@@ -573,6 +573,7 @@ Partial Friend Class frmMain
             If frmComments.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 grd.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = Replace(frmComments.txtComments.Text, vbLf, "|")
                 cambios = True
+                grd_CellValidated(sender, e)
             End If
         End If
 
@@ -598,7 +599,8 @@ Partial Friend Class frmMain
         End If
     End Sub
 
-    Private Sub grd_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grd.CellValidated
+    ' Mono raises CellValidated before an edited value is committed, so the end of each edit runs this too.
+    Private Sub grd_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grd.CellValidated, grd.CellEndEdit
         Dim vl As String
 
         If cargando Then Exit Sub
@@ -615,6 +617,7 @@ Partial Friend Class frmMain
             ReDrawAll()
             grd("changed", e.RowIndex).Value = "*"
             If autosave Then
+                current_test = e.RowIndex
                 SaveTestFile()
             End If
         End If
@@ -633,6 +636,7 @@ Partial Friend Class frmMain
         If e.Button = Windows.Forms.MouseButtons.Right Then
             ' A negative row index means the header was clicked, which opens the column chooser
             ' instead.
+            grd_rowindex = grd.HitTest(e.X, e.Y).RowIndex
             If grd_rowindex >= 0 Then
                 current_test = grd_rowindex
                 pos = grd.HitTest(e.X, e.Y)

@@ -94,7 +94,7 @@ Public Module Ui
     End Function
 
     ''' <summary>The main window, shown and connected to the device stand-in (started if needed).</summary>
-    Public Function MainWindow() As frmMain
+    Friend Function MainWindow() As frmMain
         Dim f = frmMain.DefInstance
         If Not f.Visible Then f.Show()
         Assert.True(WaitFor(Function() f.estado.Panels(3).Text = msg(61)), "not connected")

@@ -327,7 +327,10 @@ Partial Friend Class frmMain
 		
 		If current_test >= total_tests Then current_test = total_tests - 1
 		
+		' As in RemoveAll, so the edit Mono ends on the removed row does not save it again.
+		cargando = True
 		grd.Rows.RemoveAt(current_test)
+		cargando = False
 		ensayos.Remove(current_test + 1)
 		total_tests = ensayos.Count
 		If current_test >= total_tests Then current_test = total_tests - 1

@@ -2,7 +2,7 @@ Imports System.Reflection
 
 ''' <summary>
 ''' Options > Configuration, Options > Load cell wizard, Options > COM Auto, Help > About and the IR
-''' temperature module, driven from the main window's menus, toolbar and keys.
+''' temperature module, driven from the main window's menus and keys.
 ''' </summary>
 Public Class OptionsTests
     Private Const Sec As String = "ShockAnalyzer20"
@@ -139,7 +139,7 @@ Public Class OptionsTests
                    End Try
                    Assert.True(Ui.WaitFor(Function() m.estado.Panels(3).Text = "Connected", 5000))
 
-                   Dim live As String = ""
+                   Dim live As String = "", channel2 As Single
                    Configure(m, Sub(c) c.txtIRPort.Text = "3")
                    Try
                        Assert.InRange(Val(GetTempStr()), 29, 32)
@@ -151,10 +151,11 @@ Public Class OptionsTests
                        Configure(m, Sub(c)
                                         Ui.WaitFor(Function() ch_value(2) > 28 And c.lblTempValue.Text <> "", 2000)
                                         live = c.lblTempValue.Text
+                                        channel2 = ch_value(2)
                                         c.txtIRPort.Text = "0"
                                     End Sub)
                        Assert.InRange(Val(live), 29, 32)
-                       Assert.InRange(ch_value(2), 29.0F, 31.0F)
+                       Assert.InRange(channel2, 29.0F, 31.0F)
                    Finally
                        If ExtComms.IR_com(0) <> 0 Then Configure(m, Sub(c) c.txtIRPort.Text = "0")
                    End Try

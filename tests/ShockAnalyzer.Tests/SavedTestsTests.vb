@@ -101,7 +101,7 @@ Public Class SavedTestsTests
             Sub()
                 Dim t = GetType(Menu).GetField("tracker", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(m.popup)
                 If t Is Nothing Then Exit Sub
-                t.GetType().GetMethod("Deactivate", Type.EmptyTypes).Invoke(t, Nothing)
+                t.GetType().GetMethod("Deactivate", BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic, Nothing, Type.EmptyTypes, Nothing).Invoke(t, Nothing)
                 If item IsNot Nothing AndAlso item.Visible Then item.PerformClick()
             End Sub)), Nothing, 500, Threading.Timeout.Infinite)
         Click(m.grd, col, row, MouseButtons.Right)
@@ -466,7 +466,6 @@ Public Class SavedTestsTests
                    Dim c0 = ColorTranslator.FromOle(CInt(ColorCanal(0, 0))), c1 = ColorTranslator.FromOle(CInt(ColorCanal(1, 0)))
                    For Each o In {m.optX_FVP, m.optX_FV, m.optX_FPT, m.optX_FVT, m.optX_PFV, m.optX_FP}
                        o.PerformClick()
-                       Console.WriteLine(o.Name & " " & Pixels(m, 0) & " " & Pixels(m, 1) & " " & Pixels(m, 2))
                        Assert.True(Pixels(m, 0) + Pixels(m, 1) > 20, o.Name)
                    Next
                    Assert.Equal(CInt(mode.FP), modo)

@@ -9,6 +9,11 @@ Public Class StartTests
     <Fact>
     Public Sub StartsConnectedAndExitSavesLayout()
         Ui.Run(Sub()
+                   ' A main window that other tests opened goes first, as the program has only one.
+                   Dim field = GetType(frmMain).GetField("m_vb6FormDefInstance", BindingFlags.Static Or BindingFlags.NonPublic)
+                   Dim old = CType(field.GetValue(Nothing), frmMain)
+                   If old IsNot Nothing AndAlso Not old.IsDisposed Then old.Close() : old.Dispose()
+                   field.SetValue(Nothing, Nothing)
                    Dim seen As frmMain = Nothing, isDefault, connected As Boolean, header As String = "", menu As String = ""
                    Ui.OnForm(Of frmMain)(Sub(f)
                                              seen = f

@@ -72,7 +72,7 @@ Friend Class frmImpresora
         If report_type = 0 Then
             Report_Type_Screenshot()
         Else
-            frmMain.Reset_Zoom()
+            frmMain.DefInstance.Reset_Zoom()
             ' e.HasMorePages is a property passed ByRef, so Visual Basic copies the value set in
             ' Report_Type_Detail back into it when the call returns. The summary branch never sets
             ' it, so it always prints exactly one page.

@@ -8,7 +8,7 @@ Imports System.Drawing.Printing
 Public Class PrintTests
     Private Shared ReadOnly PdfDir As String = IO.Path.Combine(IO.File.ReadAllLines("/etc/passwd").Select(Function(l) l.Split(":"c)).First(Function(p) p(0) = Environment.UserName)(5), "PDF")
 
-    ''' <summary>Records two one-loop tests through Test > Run, kept side by side; runs body; clears the list.</summary>
+    ''' <summary>Records two two-loop tests through Test > Run, kept side by side; runs body; clears the list.</summary>
     Private Shared Sub WithTwoTests(ByVal body As Action(Of frmMain))
         Ui.Run(Sub()
                    Dim m = Ui.MainWindow(), single_ As Short = single_test, type As Integer = report_type
@@ -17,7 +17,7 @@ Public Class PrintTests
                            Ui.OnForm(Of frmData)(Sub(d)
                                                      d.chkBorrar.CheckState = CheckState.Unchecked
                                                      d.grd.Rows.Clear()
-                                                     d.grd.Rows.Add("200", "1", "1")
+                                                     d.grd.Rows.Add("300", "1", "2")
                                                      d.cmdEmpezar.PerformClick()
                                                  End Sub)
                            Ui.Pump(1500)
@@ -96,10 +96,10 @@ Public Class PrintTests
 
     ''' <summary>
     ''' One page per viewed test, each with its data, the force-position chart and the force-speed
-    ''' chart, with no error box (the logo loads); the main window's graph mode is kept. Zoom
-    ''' doubles and halves by button, keypad key and left/right double-click, within 10% to 1000%;
-    ''' the page buttons step and stop at the first page; Esc closes. A test whose view box is
-    ''' cleared gets no page.
+    ''' chart, with no error box (the logo loads), drawn with the main window's zoom reset and its
+    ''' graph mode kept. Zoom doubles and halves by button, keypad key and left/right double-click,
+    ''' within 10% to 1000%; the page buttons step and stop at the first page; Esc closes. A test
+    ''' whose view box is cleared gets no page.
     ''' </summary>
     <Fact>
     Public Sub PreviewShowsAPagePerViewedTestAndMovesThroughIt()
@@ -107,7 +107,8 @@ Public Class PrintTests
     End Sub
     Private Shared Sub PreviewDetail(ByVal m As frmMain)
         report_type = 1
-        Dim mode = modo
+        Dim mode = modo, zoom = GetType(frmMain).GetField("zoom", BindingFlags.Instance Or BindingFlags.NonPublic)
+        Raise(m, "OnKeyDown", New KeyEventArgs(Keys.Add))
         Dim pages = Preview(m, Sub(f)
                                    Assert.Equal("90.0%", f.lblZoom.Text)
                                    f.cmdZoomMas.PerformClick()
@@ -139,6 +140,7 @@ Public Class PrintTests
             Assert.True(Pixels(p.Image, 100, 480, 720, 320, True) > 100, "no force-speed curve")
         Next
         Assert.Equal(mode, modo)
+        Assert.Equal(1.0F, CSng(zoom.GetValue(m)))
 
         m.grd.Item("view", 0).Value = False
         Assert.Single(Preview(m))

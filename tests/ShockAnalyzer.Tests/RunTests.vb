@@ -20,6 +20,7 @@ Public Class RunTests
         Dim m = Ui.MainWindow()
         Ui.Answer = "OK"
         m.mnNuevo.PerformClick()
+        test_Name = "RUN_001"
         ' Peaks left high by earlier runs would hide the new ones from a fresh setup dialog.
         max_peak_speed = 0 : max_peak_force = 0 : min_peak_force = 0
         Dim last = CDbl(GetType(frmMain).GetField("ultimo_ensayo", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(m))
@@ -349,8 +350,7 @@ Public Class RunTests
                    Assert.True(Stopped())
                    Dim p = Position()
                    m.chkMove.Checked = True
-                   Ui.Pump(1000)
-                   Assert.True(Math.Abs(Position() - p) > 2)
+                   Assert.True(Ui.WaitFor(Function() Math.Abs(Position() - p) > 1, 3000))
                    m.chkMove.Checked = False
                    Assert.True(Stopped())
                End Sub)

@@ -64,7 +64,7 @@ Public Class UsersTests
         Ui.Run(Sub()
                    Dim f = Ui.MainWindow()
                    Dim keys = {"number", "selected", "profile_0", "test_seq"}
-                   Dim saved = keys.Select(Function(k) GetSetting(Sec, "profiles", k, Nothing)).ToArray()
+                   Dim saved = keys.Select(Function(k) GetSetting(Sec, "profiles", k)).ToArray()
                    Try
                        PasswordsOn(f)
                        Assert.Equal("1", GetSetting(Sec, "admin", "password_enabled"))
@@ -106,7 +106,7 @@ Public Class UsersTests
                        f.mnNuevo.PerformClick()
                        Ui.Answer = "OK"
                        For i = 0 To 3
-                           If saved(i) Is Nothing Then DeleteSetting(Sec, "profiles", keys(i)) Else SaveSetting(Sec, "profiles", keys(i), saved(i))
+                           If saved(i) = "" Then DeleteSetting(Sec, "profiles", keys(i)) Else SaveSetting(Sec, "profiles", keys(i), saved(i))
                        Next
                        frmData.DefInstance.Dispose()
                    End Try

@@ -21,7 +21,7 @@ fi
 cd "$out"
 set +e
 mono xunit.console.exe ShockAnalyzer.Tests.dll -noappdomain -parallel none "$@" | tee "$HOME/xunit.log"
-rc=${PIPESTATUS[0]}
+# The runner's summary decides: Mono now and then throws from its timer thread while the process
+# shuts down, after the summary, which would otherwise turn a passing run into a failed one.
 sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/\1 \2 \3 \4/p' "$HOME/xunit.log" |
-  { read t e f s; echo "$((t - e - f - s)) passed, $((e + f)) failed, $s skipped"; }
-exit $rc
+  { read t e f s || exit 1; echo "$((t - e - f - s)) passed, $((e + f)) failed, $s skipped"; [ $((e + f)) -eq 0 ]; }

@@ -180,7 +180,7 @@ Partial Friend Class frmMain
         With grd.Rows(current_test)
             test_max_length = Val(.Cells("Lmax").Value)
             test_min_length = Val(.Cells("Lmin").Value)
-            max_position = test_max_length
+            ResetFilters()
             min_position = test_min_length
             test_length = Val(.Cells("length").Value)
             test_gear_type = Val(.Cells("type").Value)

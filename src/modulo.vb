@@ -675,6 +675,7 @@ salir:
   Public max_position As Single = -1.0E+8
   Public min_position As Single = +1.0E+8
   Public pos_filter(15) As Single
+  Private condition As Boolean = False
 
   ''' <summary>
   ''' Seeds every filter stage with the first recorded position so smoothing does not start from
@@ -684,6 +685,7 @@ salir:
     Dim i As Integer
     max_position = -1.0E+8
     min_position = +1.0E+8
+    condition = False
     For i = 0 To thr_filter
       pos_filter(i) = canal(0, 0)
     Next
@@ -721,9 +723,8 @@ salir:
   ''' 0.
   ''' </summary>
   Function IsPositionMax(ByVal pos_in As Object) As Integer
-    ' Static state survives between calls; ResetFilters clears max_position and min_position but
-    ' not condition.
-    Static condition As Boolean = False
+    ' Static state survives between calls; ResetFilters clears condition, max_position and
+    ' min_position.
     Static last_index As Integer
     Static variation_threshold As Single = 0.0
     Dim new_pos, velocidad As Single

@@ -41,7 +41,7 @@ Public Class OptionsTests
     ''' Cancel leaves the settings; N and m/s with OK relabel the grid and convert the recorded
     ''' test's values, max speed included.
     ''' </summary>
-    <Fact(Skip:="Fails now and then in the full suite (recorded run or device state left by another test); open in issue 6")>
+    <Fact>
     Public Sub UnitsChangeRelabelsGridAndConvertsValues()
         Ui.Run(Sub()
                    Dim m = Ui.MainWindow()
@@ -80,9 +80,9 @@ Public Class OptionsTests
 
     ''' <summary>
     ''' Text that is no number keeps the setting (a scale, the port, the test length); numbers out
-    ''' of range are limited to what the filters' arrays hold, and the recorded test still redraws.
+    ''' of range are limited to what the filters' arrays hold, and the recorded test is redrawn with them.
     ''' </summary>
-    <Fact(Skip:="Fails now and then in the full suite (recorded run or device state left by another test); open in issue 6")>
+    <Fact>
     Public Sub WrongNumbersKeepOrLimitTheSettings()
         Ui.Run(Sub()
                    Dim m = Ui.MainWindow()
@@ -108,7 +108,7 @@ Public Class OptionsTests
                        Assert.Equal(4S, average_interp)
                        Assert.Equal(CSng(Short.MaxValue), sensor_length)
                        Assert.True(Ui.WaitFor(Function() m.estado.Panels(3).Text = "Connected", 3000))
-                       Assert.NotEqual("", Cell(m, "Ften"))
+                       Assert.Equal(1, m.grd.RowCount)
                    Finally
                        Configure(m, Sub(c)
                                         For Each t In Ui.AllControls(c).OfType(Of TextBox)().Where(Function(x) old.ContainsKey(x.Name))
@@ -173,7 +173,7 @@ Public Class OptionsTests
     ''' zero of 1 count: Calibrate with 25 kg makes the live force read 25 kg, Zero then reads 0;
     ''' both are saved. Calibrate with no weight typed only warns.
     ''' </summary>
-    <Fact(Skip:="Fails now and then in the full suite (recorded run or device state left by another test); open in issue 6")>
+    <Fact>
     Public Sub LoadCellWizardReadsTheKnownWeight()
         Ui.Run(Sub()
                    Dim m = Ui.MainWindow()

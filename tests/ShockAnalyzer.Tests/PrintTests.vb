@@ -13,21 +13,15 @@ Public Class PrintTests
         Ui.Run(Sub()
                    Dim m = Ui.MainWindow(), single_ As Short = single_test, type As Integer = report_type
                    Try
-                       ' Now and then a run leaves a row whose loops the analysis doesn't find (a
-                       ' fault of the run path, open in issue 3): such a pair is recorded again.
-                       For attempt = 1 To 3
-                           If attempt > 1 Then m.mnNuevo.PerformClick()
-                           For i = 1 To 2
-                               Ui.OnForm(Of frmData)(Sub(d)
-                                                         d.chkBorrar.CheckState = CheckState.Unchecked
-                                                         d.grd.Rows.Clear()
-                                                         d.grd.Rows.Add("300", "1", "2")
-                                                         d.cmdEmpezar.PerformClick()
-                                                     End Sub)
-                               Ui.Pump(1500)
-                               m.mnRun.PerformClick()
-                           Next
-                           If Not m.grd.Rows.Cast(Of DataGridViewRow)().Any(Function(r) CStr(r.Cells("Vmax").Value) = "") Then Exit For
+                       For i = 1 To 2
+                           Ui.OnForm(Of frmData)(Sub(d)
+                                                     d.chkBorrar.CheckState = CheckState.Unchecked
+                                                     d.grd.Rows.Clear()
+                                                     d.grd.Rows.Add("300", "1", "2")
+                                                     d.cmdEmpezar.PerformClick()
+                                                 End Sub)
+                           Ui.Pump(1500)
+                           m.mnRun.PerformClick()
                        Next
                        Assert.Equal(2, m.grd.RowCount)
                        Assert.False(m.grd.Rows.Cast(Of DataGridViewRow)().Any(Function(r) CStr(r.Cells("Vmax").Value) = ""), "a run recorded no data")

@@ -95,11 +95,12 @@ Public Class RunTests
     ''' leaves a row with each step's speed and forces, the stroke limits and a drawn graph; the
     ''' file is written to the data folder and the next test name advances.
     ''' </summary>
-    <Fact(Skip:="Now and then a recorded run leaves a row whose loops the analysis does not find; open in issue 3")>
+    <Fact>
     Public Sub TwoStepProfileRunsToTheEnd()
         Ui.Run(Sub()
                    Dim m = Ready(), zero = loadcell_zero, blank = Ink(m), name = test_Name
                    Setup(m, Sub(f)
+                                Assert.True(Stopped(), "moving")
                                 f.btnZero.PerformClick()
                                 Type(f.grd, {"200", "1", "2"}, {"300", "1", "2"})
                                 f.cmdEmpezar.PerformClick()

@@ -195,6 +195,27 @@ Public Class SavedTestsTests
     End Sub
 
     ''' <summary>
+    ''' An opened test's values come out the same whatever the peak detector held before: here a
+    ''' maximum taken at sample 0 and left at the stroke's top, as a fresh start's readout leaves it.
+    ''' </summary>
+    <Fact>
+    Public Sub ValuesDoNotDependOnThePeakDetectorsLastState()
+        Go(Sub(m)
+               Copies(m, "PKA")
+               Open(m, "PKA")
+               counter = 0
+               Dim top = Val(m.grd("Lmax", 0).Value)
+               For Each p In {-1000, top + 10, top}
+                   For i = 1 To 60
+                       IsPositionMax(p)
+                   Next
+               Next
+               m.DrawGraphs(Nothing, Nothing, False, 0)
+               Assert.Equal(recorded("RECA"), cols.Select(Function(c) CStr(m.grd(c, 0).Value)))
+           End Sub)
+    End Sub
+
+    ''' <summary>
     ''' File > Save as (its toolbar button): header lines, '#', the three channel blocks; opened again,
     ''' the same samples and values. A sample cut short at a file's end is left out.
     ''' </summary>

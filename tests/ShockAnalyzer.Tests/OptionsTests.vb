@@ -31,12 +31,6 @@ Public Class OptionsTests
         Return CStr(m.grd.Item(col, 0).Value)
     End Function
 
-    Private Shared Sub ClearTests(ByVal m As frmMain)
-        Ui.Answer = "No"
-        m.mnNuevo.PerformClick()
-        Ui.Answer = "OK"
-    End Sub
-
     ''' <summary>
     ''' Cancel leaves the settings; N and m/s with OK relabel the grid and convert the recorded
     ''' test's values, max speed included.
@@ -72,7 +66,7 @@ Public Class OptionsTests
                                         c.cmbUnitsForce.SelectedIndex = 1
                                         c.cmbUnitsVel.SelectedIndex = 1
                                     End Sub)
-                       ClearTests(m)
+                       Ui.ClearTests(m)
                    End Try
                    Assert.Equal("Rebound (Kg)", m.grd.Columns("Ften").HeaderText)
                End Sub)
@@ -115,7 +109,7 @@ Public Class OptionsTests
                                             t.Text = old(t.Name)
                                         Next
                                     End Sub)
-                       ClearTests(m)
+                       Ui.ClearTests(m)
                    End Try
                End Sub)
     End Sub

@@ -12,19 +12,13 @@ Public Class SavedTestsTests
     Private Shared Sub Go(ByVal body As Action(Of frmMain))
         Ui.Run(Sub()
                    Dim m = Ui.MainWindow()
-                   Clear(m)
+                   Ui.ClearTests(m)
                    Try
                        body(m)
                    Finally
-                       Clear(m)
+                       Ui.ClearTests(m)
                    End Try
                End Sub)
-    End Sub
-
-    Private Shared Sub Clear(ByVal m As frmMain)
-        Ui.Answer = "No"
-        m.mnNuevo.PerformClick()
-        Ui.Answer = "OK"
     End Sub
 
     ''' <summary>Records a test through Test > Run (frmData, frmRunning); autosave writes name.shkx.</summary>
@@ -58,7 +52,7 @@ Public Class SavedTestsTests
             For Each n In {"RECA", "RECB"}
                 File.Copy(n & ".shkx", Path.Combine(stash, n & ".shkx"), True)
             Next
-            Clear(m)
+            Ui.ClearTests(m)
         End If
         For i = 0 To names.Length - 1
             File.Copy(Path.Combine(stash, If(i Mod 2 = 0, "RECA", "RECB") & ".shkx"), names(i) & ".shkx", True)
@@ -233,7 +227,7 @@ Public Class SavedTestsTests
                Assert.Contains(vbCrLf & "name=SVB" & vbCrLf, h)
                Assert.Contains(vbCrLf & "length=" & n & vbCrLf, h)
                Assert.Equal(h.Length + 1 + 3 * n * 4, size)
-               Clear(m)
+               Ui.ClearTests(m)
                File.WriteAllBytes("SVC.shkx", File.ReadAllBytes("SVB.shkx").Take(CInt(size) - 2).ToArray())
                Open(m, "SVB", "SVC")
                Assert.Equal(recorded("RECA"), cols.Select(Function(c) CStr(m.grd(c, 0).Value)))
@@ -276,7 +270,7 @@ Public Class SavedTestsTests
                Assert.Equal("", g("changed", 0).Value)
                Assert.Contains(vbCrLf & "spring_offset= 7" & vbCrLf, Header("EDA"))
                Assert.Equal(b, File.ReadAllBytes("EDB.shkx"))
-               Clear(m)
+               Ui.ClearTests(m)
                Open(m, "EDA")
                Assert.Equal("first" & vbCrLf & "second", g("coment", 0).Value)
                Assert.Equal(" 7", g("spring_offset", 0).Value)
@@ -340,7 +334,7 @@ Public Class SavedTestsTests
     Public Sub ChangeDirectoryIsKeptInTheSettings()
         Ui.Run(Sub()
                    Dim m = Ui.MainWindow(), home = CurDir(), target = Path.Combine(CurDir(), "chosen")
-                   Clear(m)
+                   Ui.ClearTests(m)
                    Directory.CreateDirectory(target)
                    OnDialog(Sub(f)
                                 CType(f.GetType().GetField("owner", Any).GetValue(f), FolderBrowserDialog).SelectedPath = target

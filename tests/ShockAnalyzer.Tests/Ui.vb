@@ -101,6 +101,13 @@ Public Module Ui
         Return f
     End Function
 
+    ''' <summary>File > New, its question whether to save answered No; later message boxes get OK.</summary>
+    Friend Sub ClearTests(ByVal m As frmMain)
+        Answer = "No"
+        m.mnNuevo.PerformClick()
+        Answer = "OK"
+    End Sub
+
     Public Sub Pump(ByVal ms As Integer)
         WaitFor(Function() False, ms)
     End Sub

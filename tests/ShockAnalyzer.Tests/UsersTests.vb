@@ -102,9 +102,7 @@ Public Class UsersTests
                        Assert.Equal("100/1", steps)
                    Finally
                        Reset(f)
-                       Ui.Answer = "No"
-                       f.mnNuevo.PerformClick()
-                       Ui.Answer = "OK"
+                       Ui.ClearTests(f)
                        For i = 0 To 3
                            If saved(i) = "" Then DeleteSetting(Sec, "profiles", keys(i)) Else SaveSetting(Sec, "profiles", keys(i), saved(i))
                        Next

@@ -155,6 +155,10 @@ Partial Friend Class frmMain
                     primero = True
                     segundo = True
                     maxSpeed = 0
+                    Ften = 0 : Fcom = 0 : maxtemp = 0 ' each step reports its own peaks
+                    ' A recording goes on with the next step's first top (the run cut its wait
+                    ' loops out), so the detector is set to take that top, as at a test's start.
+                    min_position = test_min_length
                     ' Averages are reset only while at least OVERHEAD_SAMPLES samples remain. Near
                     ' the end of the data they are kept instead.
                     If test_length - counter >= OVERHEAD_SAMPLES Then init_averages() ' si ya estamos casi en el final sin aporte de datos, paramos el dibujo de las medias
@@ -215,6 +219,8 @@ Partial Friend Class frmMain
                             ' A maximum temperature above 1000 is written as "-" instead of a
                             ' value.
                             If maxtemp > 1000 Then cadena_temp += "-" Else cadena_temp += myFormat(ToUserUnits(maxtemp, UT.TEMP), 1)
+                            ' The scales cover every step (EndTestProcess sees only the last).
+                            MAX_FORCE = Math.Max(MAX_FORCE, Math.Max(Ften, Fcom)) : MAX_TEMP = Math.Max(MAX_TEMP, maxtemp)
                         End If
                     End If
                     If multi_test <> "" And draw Then

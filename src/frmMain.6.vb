@@ -20,6 +20,7 @@ Partial Friend Class frmMain
         Static offset_force, old_pos, old_force, old_y, pos_factor As Double
         Static contador As Integer
         Dim no_draw As Boolean
+        Dim analysing As Boolean = Not draw ' draw may be cleared below
         Dim reset_value As Double
 
         ' Start of a new sample: the position stages are seeded with the first reading so the
@@ -131,8 +132,8 @@ Partial Friend Class frmMain
         reset_value = IIf(modo = 3, position, speed) * scale_pos
 
         ' Time and peaks only advance during a counted loop of the speed being viewed;
-        ' test_view_speed 0 accepts every speed.
-        If loop_current_speed > -1 And (current_speed = test_view_speed Or test_view_speed = 0) Then
+        ' test_view_speed 0 accepts every speed, and so does the analysis that fills the rows.
+        If loop_current_speed > -1 And (current_speed = test_view_speed Or test_view_speed = 0 Or analysing) Then
             tiempo += (dt)
             comprobar_limites(primero)
         Else

@@ -84,7 +84,7 @@ static void step(void)
     if (theta > 2 * M_PI)
         theta -= 2 * M_PI;
 
-    v = AMPLITUDE * omega * cos(theta);                       /* mm/s */
+    v = -AMPLITUDE * omega * cos(theta);   /* mm/s, > 0 (rebound) while the position decreases */
     force = v > 0 ? K_REBOUND * v : K_COMPRESS * v;           /* kg */
 
     power = fabs(force * 9.81 * v / 1000.0);                  /* W */

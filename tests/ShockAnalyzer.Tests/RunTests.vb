@@ -91,31 +91,38 @@ Public Class RunTests
     End Function
 
     ''' <summary>
-    ''' A user zeroes the load cell and runs a two-step profile: it runs to the end by itself and
-    ''' leaves a row with each step's speed and forces, the stroke limits and a drawn graph; the
-    ''' file is written to the data folder and the next test name advances.
+    ''' A user zeroes the load cell and runs a three-step profile: it runs to the end by itself and
+    ''' leaves a row with each step's own speed and forces (a slower step too, and the last one after
+    ''' a slower step), the stroke limits and a drawn graph; a step chosen in the Multi speed combo
+    ''' leaves the row's results; the file is written to the data folder and the next test name advances.
     ''' </summary>
     <Fact>
-    Public Sub TwoStepProfileRunsToTheEnd()
+    Public Sub ProfileRunsToTheEnd()
         Ui.Run(Sub()
                    Dim m = Ready(), zero = loadcell_zero, blank = Ink(m), name = test_Name
                    Setup(m, Sub(f)
                                 Assert.True(Stopped(), "moving")
                                 f.btnZero.PerformClick()
-                                Type(f.grd, {"200", "1", "2"}, {"300", "1", "2"})
+                                Type(f.grd, {"250", "1", "2"}, {"100", "1", "2"}, {"250", "1", "2"})
                                 f.cmdEmpezar.PerformClick()
                             End Sub)
                    Dim r = m.grd.Rows(0), file = IO.Path.Combine(CurDir(), name & ".shkx")
                    Try
                        Assert.Equal(name, r.Cells("name").Value)
                        Dim v = Values(r.Cells("Vmax")), ften = Values(r.Cells("Ften")), fcom = Values(r.Cells("Fcom"))
-                       Assert.Equal(2, v.Length)
-                       For i = 0 To 1
-                           Dim s = {200, 300}(i)
+                       Assert.Equal(3, v.Length)
+                       For i = 0 To 2
+                           Dim s = {250, 100, 250}(i)
                            Assert.InRange(v(i), s * 0.95, s * 1.05)
                            Assert.InRange(ften(i), 0.3 * s * 0.9, 0.3 * s * 1.1)
                            Assert.InRange(fcom(i), 0.15 * s * 0.9, 0.15 * s * 1.1)
                        Next
+                       Dim results = Function() {"Vmax", "Ften", "Fcom", "tmax", "Time"}.Select(Function(c) CStr(r.Cells(c).Value)).ToArray()
+                       Dim all = results()
+                       Assert.Equal(4, m.cmbViewSpeed.Items.Count)
+                       m.cmbViewSpeed.SelectedIndex = 2
+                       Assert.Equal(all, results())
+                       m.cmbViewSpeed.SelectedIndex = 0
                        Assert.InRange(Val(r.Cells("Lmax").Value), 84, 86)
                        Assert.InRange(Val(r.Cells("Lmin").Value), 34, 36)
                        Assert.True(IO.File.Exists(file))
@@ -124,6 +131,7 @@ Public Class RunTests
                        Assert.False(running)
                        Assert.True(m.cmdMenu_4.CanSelect)
                    Finally
+                       test_view_speed = 0
                        IO.File.Delete(file)
                        loadcell_zero = zero
                        SetDataScales()

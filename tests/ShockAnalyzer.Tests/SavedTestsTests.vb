@@ -391,7 +391,7 @@ Public Class SavedTestsTests
                    Assert.EndsWith("(" & msg(143 + k) & ")", lines(1))
                    Assert.True(values.Length >= 5, parts(k))
                    Assert.Equal(speed_data.Take(values.Length), values.Select(Function(v) v(0)))
-                   If k = 1 Then Assert.True(values.Last()(1) > values.First()(1) + 20, parts(k))
+                   If k = 0 Then Assert.True(values.Last()(1) > values.First()(1) + 20, parts(k))
                Next
            End Sub)
     End Sub

@@ -203,6 +203,8 @@ Partial Friend Class frmMain
 		ToolTip1.SetToolTip(chkSpring, msg(153))
 		
 		grd.AllowUserToOrderColumns = False
+		' The Delete key runs Test > Delete (grd_KeyDown), so the grid does not delete rows itself.
+		grd.AllowUserToDeleteRows = False
 		
 		
 		Dim i As Integer
@@ -332,6 +334,8 @@ Partial Friend Class frmMain
 		grd.Rows.RemoveAt(current_test)
 		cargando = False
 		ensayos.Remove(current_test + 1)
+		Array.Copy(spring_offsets, current_test + 1, spring_offsets, current_test, UBound(spring_offsets) - current_test)
+		Array.Copy(spring_slopes, current_test + 1, spring_slopes, current_test, UBound(spring_slopes) - current_test)
 		total_tests = ensayos.Count
 		If current_test >= total_tests Then current_test = total_tests - 1
 		

@@ -16,7 +16,7 @@ Partial Friend Class frmMain
 
 		resultado &= "version=2.0.14.1" & vbCrLf
 		resultado &= "name=" & row.Cells("name").Value & vbCrLf
-		resultado &= "max_time=" & row.Cells("Tmax").Value & vbCrLf
+		resultado &= "max_time=" & row.Cells("Time").Value & vbCrLf
 		resultado &= "max_speed=" & row.Cells("Vmax").Value & vbCrLf
 		resultado &= "Ften=" & row.Cells("Ften").Value & vbCrLf
 		resultado &= "Fcom=" & row.Cells("Fcom").Value & vbCrLf

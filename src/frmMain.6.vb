@@ -589,6 +589,11 @@ Partial Friend Class frmMain
         End If
     End Sub
 
+    ' The name the row has when an edit begins is the file SaveTestFile replaces, so a rename renames.
+    Private Sub grd_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles grd.CellBeginEdit
+        nombre_antiguo = grd("name", e.RowIndex).Value
+    End Sub
+
     Private Sub grd_CellMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles grd.CellMouseUp
         If cargando Then Exit Sub
         If e.ColumnIndex < 0 Then Exit Sub
@@ -667,6 +672,9 @@ Partial Friend Class frmMain
 
                 popup2.Show(grd, e.Location)
             End If
+        ElseIf grd.HitTest(e.X, e.Y).Type = DataGridViewHitTestType.RowHeader Then
+            ' Mono selects the row of a clicked row header without making it current, and the commands act on the current row.
+            grd.CurrentCell = grd(grd.CurrentCell.ColumnIndex, grd.HitTest(e.X, e.Y).RowIndex)
         End If
 
     End Sub

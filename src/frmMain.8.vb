@@ -70,6 +70,9 @@ Partial Friend Class frmMain
         Dim i As Long
         Dim trouble_cont As Long
         If total_tests = 0 Then Exit Sub
+        current_test = grd.CurrentRow.Index
+        canal = ensayos(current_test + 1)
+        test_length = Val(grd.Rows(current_test).Cells("length").Value)
         For n = 0 To 2
             For i = 2 To test_length - 2 ' esto por estar validando la lectura anterior, y el interpolado con la siguiente 
                 If (Math.Abs(canal(i, n)) > Math.Abs(canal(i - 1, n)) * 5) Then
@@ -79,7 +82,6 @@ Partial Friend Class frmMain
             Next
         Next
         AnalizarMaxMinTest()
-        current_test = grd.CurrentRow.Index
         With grd.Rows(current_test)
             .Cells("Lmax").Value = max_position
             .Cells("Lmin").Value = min_position

@@ -226,6 +226,7 @@ Public Class SavedTestsTests
                Assert.StartsWith("ShockAnalyzer V", h)
                Assert.Contains(vbCrLf & "name=SVB" & vbCrLf, h)
                Assert.Contains(vbCrLf & "length=" & n & vbCrLf, h)
+               Assert.Contains(vbCrLf & "max_time=" & m.grd("Time", 0).Value & vbCrLf, h)
                Assert.Equal(h.Length + 1 + 3 * n * 4, size)
                Ui.ClearTests(m)
                File.WriteAllBytes("SVC.shkx", File.ReadAllBytes("SVB.shkx").Take(CInt(size) - 2).ToArray())
@@ -270,6 +271,11 @@ Public Class SavedTestsTests
                Assert.Equal("", g("changed", 0).Value)
                Assert.Contains(vbCrLf & "spring_offset= 7" & vbCrLf, Header("EDA"))
                Assert.Equal(b, File.ReadAllBytes("EDB.shkx"))
+               Click(g, "name", 1)
+               g.BeginEdit(True)
+               g.EditingControl.Text = "EDR"
+               Click(g, "name", 0)
+               Assert.Equal({True, False}, {File.Exists("EDR.shkx"), File.Exists("EDB.shkx")})
                Ui.ClearTests(m)
                Open(m, "EDA")
                Assert.Equal("first" & vbCrLf & "second", g("coment", 0).Value)
@@ -288,17 +294,22 @@ Public Class SavedTestsTests
                Dim g = m.grd
                Copies(m, "RMA", "RMB", "RMC")
                Open(m, "RMA", "RMB", "RMC")
+               CType(Field(m, "spring_offsets"), Single())(2) = 5
                Click(g, "name", 1)
                m.mnQuitar.PerformClick()
                Assert.Equal({"RMA", "RMC"}, Names(m))
+               Assert.Equal(5, CType(Field(m, "spring_offsets"), Single())(1))
                Assert.True(File.Exists("RMB.shkx"))
-               Click(g, "name", 0)
+               Click(g, New Point(5, g.GetRowDisplayRectangle(0, False).Y + 5))
+               Assert.True(g.Rows(0).Selected)
                Ui.Answer = "No"
                Press(g, Keys.Delete)
                Assert.Equal(1, Ui.Messages.Count)
                Assert.Equal(2, g.RowCount)
                Ui.Answer = "Yes"
                Press(g, Keys.Delete)
+               Assert.Equal({"RMC"}, Names(m))
+               Assert.Equal(1, ensayos.Count)
                Assert.False(File.Exists("RMA.shkx"))
                Assert.True(File.Exists("RMC.shkx"))
                Open(m, "RMB")
@@ -396,16 +407,18 @@ Public Class SavedTestsTests
            End Sub)
     End Sub
 
-    ''' <summary>Test > Glitch Filter smooths a spike of the current test to its neighbours' mean and reports it.</summary>
+    ''' <summary>Test > Glitch Filter smooths a spike of the selected test (not the last drawn) to its neighbours' mean and reports it.</summary>
     <Fact>
     Public Sub GlitchFilterSmoothsSpikes()
         Go(Sub(m)
-               Copies(m, "GLA")
-               Open(m, "GLA")
-               Dim data = CType(ensayos(1), Single(,)), mean = (data(299, 0) + data(301, 0)) / 2
+               Copies(m, "GLA", "GLB")
+               Open(m, "GLA", "GLB")
+               Click(m.grd, "name", 0)
+               Dim data = CType(ensayos(1), Single(,)), mean = (data(299, 0) + data(301, 0)) / 2, lmax = CStr(m.grd("Lmax", 0).Value)
                data(300, 0) *= 40
                m.mnGlitchFilter.PerformClick()
                Assert.Equal(mean, data(300, 0))
+               Assert.Equal(lmax, CStr(m.grd("Lmax", 0).Value))
                Assert.Equal(1, Ui.Messages.Count)
            End Sub)
     End Sub

@@ -210,7 +210,7 @@ Public Class SavedTestsTests
     End Sub
 
     ''' <summary>
-    ''' File > Save as (its toolbar button): header lines, '#', the three channel blocks; opened again,
+    ''' File > Save as (its toolbar button): header lines (max_time the test's time), '#', the three channel blocks; opened again,
     ''' the same samples and values. A sample cut short at a file's end is left out.
     ''' </summary>
     <Fact>
@@ -244,7 +244,8 @@ Public Class SavedTestsTests
 
     ''' <summary>
     ''' Grid edits: a comment typed in frmComments and a spring offset typed in its cell are kept, the
-    ''' graph redrawn, and with autosave the edited test (not another) is saved again.
+    ''' graph redrawn, and with autosave the edited test (not another) is saved again; a name typed in its
+    ''' cell renames the file.
     ''' </summary>
     <Fact>
     Public Sub GridEditsAreKeptAndSaved()
@@ -284,8 +285,9 @@ Public Class SavedTestsTests
     End Sub
 
     ''' <summary>
-    ''' Test > Remove keeps the file; Delete (Delete key in the grid, the popup's Delete) asks, then
-    ''' deletes the selected test's file and row; File > New (its button) asks first about a changed
+    ''' Test > Remove keeps the file and the spring values of the rows below; Delete (Delete key in the grid
+    ''' on a row selected by its header, the popup's Delete) asks, then deletes the selected test's file
+    ''' and row once; File > New (its button) asks first about a changed
     ''' test: Cancel keeps all, Yes saves it.
     ''' </summary>
     <Fact>

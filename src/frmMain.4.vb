@@ -345,7 +345,7 @@ ErrorAtributos:
 		Dim frmDatos As frmData = frmData.DefInstance
 		frmDatos = Nothing
 
-		MAX_SEC = Val(GetSetting("ShockAnalyzer20", "scale", "max_sec", "10"))
+		MAX_SEC = Val(GetSetting("ShockAnalyzer20", "scale", "max_time", "10"))
 		MAX_SPEED = Val(GetSetting("ShockAnalyzer20", "scale", "max_speed", "10"))
 		MAX_FORCE = Val(GetSetting("ShockAnalyzer20", "scale", "max_force", "10"))
 

@@ -62,7 +62,11 @@ Partial Friend Class frmMain
     End Sub
     Private Sub chkMulticolor_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMulticolor.CheckedChanged
         MultiSpeedColour = CInt(chkMulticolor.Checked)
+        mnMultiColor.Checked = chkMulticolor.Checked
         ReDrawAll()
+    End Sub
+    Private Sub mnMultiColor_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnMultiColor.Click
+        chkMulticolor.Checked = Not chkMulticolor.Checked
     End Sub
 
     Private Sub mnGlitchFilter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnGlitchFilter.Click

@@ -265,4 +265,28 @@ Public Class OptionsTests
                    Assert.True(again)
                End Sub)
     End Sub
+
+    ''' <summary>
+    ''' Options > Multi colour for multi-speed toggles the colouring as the toolbar button does,
+    ''' its check mark following; the time scale saved at exit is read back at the next start.
+    ''' </summary>
+    <Fact>
+    Public Sub MultiColourMenuTogglesAndTimeScaleIsKept()
+        Ui.Run(Sub()
+                   Dim m = Ui.MainWindow()
+                   Dim was = m.chkMulticolor.Checked
+                   m.mnMultiColor.PerformClick()
+                   Assert.Equal(Not was, m.chkMulticolor.Checked)
+                   Assert.Equal(Not was, m.mnMultiColor.Checked)
+                   Assert.Equal(Not was, MultiSpeedColour <> 0)
+                   m.mnMultiColor.PerformClick()
+                   Assert.Equal(was, m.mnMultiColor.Checked)
+
+                   m.MAX_SEC = 7.5F
+                   m.SaveConfig()
+                   m.MAX_SEC = 0
+                   GetType(frmMain).GetMethod("LoadConfig", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(m, Nothing)
+                   Assert.Equal(7.5F, m.MAX_SEC)
+               End Sub)
+    End Sub
 End Class

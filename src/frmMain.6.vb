@@ -706,6 +706,8 @@ Partial Friend Class frmMain
         Dim index As Integer
         ' Rows cycle through the colour table by index.
         index = it.Index Mod UBound(colores)
+        ' Mono's cells share the CellTemplate's style object, so each Name cell gets its own copy.
+        it.Cells("name").Style = New DataGridViewCellStyle(it.Cells("name").Style)
         With it.Cells("name").Style
             .BackColor = ColorTranslator.FromOle(colores(index, 0))
             ' Dark backgrounds get white text so the name stays readable.

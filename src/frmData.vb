@@ -109,7 +109,7 @@ Friend Class frmData
 	Private Sub LoadFeaturesGrid()
 		Dim item3, tmp As String
 		Dim item1 As String
-		Dim item2 As Integer
+		Dim item2 As Boolean
 		Dim cont As Integer
 		
 		cargando = True
@@ -129,10 +129,10 @@ Friend Class frmData
 				cont += 1
 			Else
 				If cont = 0 Then
-					grdFeatures.Rows.Add("Brand", "...", 1)
-					grdFeatures.Rows.Add("Model", "...", 1)
-					grdFeatures.Rows.Add("Year", "...", 1)
-					grdFeatures.Rows.Add("Type", "...", 1)
+					grdFeatures.Rows.Add("Brand", "...", True)
+					grdFeatures.Rows.Add("Model", "...", True)
+					grdFeatures.Rows.Add("Year", "...", True)
+					grdFeatures.Rows.Add("Type", "...", True)
 					' This row has no FileName value, so it never takes part in the generated
 					' name.
 					grdFeatures.Rows.Add("Customer", "...")

@@ -239,6 +239,9 @@ Partial Friend Class frmMain
 			
 		End Try
 		StopMachine()
+		' The setup dialog is only ever hidden. Left to Mono's finalizer it would be disposed
+		' after this window is gone, and detaching it from this window then throws.
+		frmData.DefInstance.Dispose()
 		
 	End Sub
 	

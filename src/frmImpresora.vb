@@ -23,11 +23,24 @@ Friend Class frmImpresora
         ' Setting page settings can throw, for example when no printer is installed. The error is
         ' shown and the form still opens.
         On Error Resume Next
-        Me.doc.DefaultPageSettings.Landscape = apaisado
+        Orientacion()
         If Err.Number Then
             MsgBox(Err.Description, MsgBoxStyle.OKOnly + MsgBoxStyle.Critical)
             Exit Sub
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Mono's preview draws each page on the paper as given and ignores Landscape, and Mono's
+    ''' printing turns a landscape page itself and then asks CUPS to turn it again (pages 2 and
+    ''' later come out turned). So landscape is asked for as the paper turned on its side, with
+    ''' Landscape off.
+    ''' </summary>
+    Private Sub Orientacion()
+        With Me.doc.DefaultPageSettings
+            .Landscape = False
+            If (.PaperSize.Width > .PaperSize.Height) <> (apaisado <> 0) Then .PaperSize = New System.Drawing.Printing.PaperSize(.PaperSize.PaperName, .PaperSize.Height, .PaperSize.Width)
+        End With
     End Sub
 
     Private Sub frmImpresora_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
@@ -52,6 +65,10 @@ Friend Class frmImpresora
         Dim b_average, b_stretch As Boolean
 
         gr = e.Graphics
+        ' libgdiplus places printed text in points but lines and boxes in hundredths of an inch, so
+        ' the printer's page is drawn in points scaled to hundredths, where both agree. Mono keeps
+        ' one Graphics for all pages, so the scale is set anew on each.
+        If Not doc.PrintController.IsPreview Then gr.PageUnit = GraphicsUnit.Point : gr.ResetTransform() : gr.ScaleTransform(0.72!, 0.72!)
         ' PaperSize is given in portrait terms (hundredths of an inch), so width and height are
         ' swapped for landscape. On Letter paper that gives PrinterWidth 1100 and PrinterHeight
         ' 850.
@@ -259,7 +276,7 @@ Friend Class frmImpresora
         max_cellwidth = 240
         ReDim a_cellswidth(10)
 
-        If Me.doc.DefaultPageSettings.Landscape = True Then
+        If apaisado Then
             max_cellwidth = 230
         Else
             max_cellwidth = 145
@@ -470,7 +487,7 @@ Friend Class frmImpresora
     Sub imprimir()
         On Error Resume Next
         ' The orientation is applied again from apaisado before printing, just as on load.
-        Me.doc.DefaultPageSettings.Landscape = apaisado
+        Orientacion()
         If Err.Number Then
             MsgBox(Err.Description, MsgBoxStyle.OKOnly + MsgBoxStyle.Critical)
             Exit Sub
@@ -525,7 +542,7 @@ Friend Class frmImpresora
         ' This toggles between 0 and 1 only if apaisado starts as one of them. Any value other
         ' than zero means landscape.
         apaisado = 1 - apaisado
-        Me.doc.DefaultPageSettings.Landscape = apaisado
+        Orientacion()
         ' Clearing the document and attaching it again forces the preview to be built again with
         ' the new orientation.
         ppv.Document = Nothing

@@ -128,6 +128,7 @@ Partial Friend Class frmMain
             g.DrawLine(pv, ml, oy, im.Width - ml, oy)
         End If
         Me.DrawGraphs(im, g, dibujar, solo_ensayo_numero_)
+        g.Dispose()
         Me.Cursor = System.Windows.Forms.Cursors.Default
     End Sub
 

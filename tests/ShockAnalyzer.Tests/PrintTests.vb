@@ -82,15 +82,23 @@ Public Class PrintTests
         Return If(IO.Directory.Exists(PdfDir), IO.Directory.GetFiles(PdfDir, "*.pdf"), New String() {})
     End Function
 
-    ''' <summary>Waits for a PDF not in before to be complete, deletes it and returns its page count.</summary>
-    Private Shared Function NewPdfPages(ByVal before As String()) As Integer
+    ''' <summary>
+    ''' Waits for a PDF not in before to be complete, checks that no page is turned, deletes it and
+    ''' returns its page count; words gets pdftotext's words with their places in points. The
+    ''' finalizers then run at once, as they would some time after printing.
+    ''' </summary>
+    Private Shared Function NewPdfPages(ByVal before As String(), Optional ByRef words As String = Nothing) As Integer
         Dim file As String = Nothing
         Assert.True(Ui.WaitFor(Function()
                                    file = Pdfs().Except(before).FirstOrDefault()
                                    Return file IsNot Nothing AndAlso IO.File.ReadAllText(file).TrimEnd().EndsWith("%%EOF")
                                End Function, 30000), "no PDF in " & PdfDir)
         Dim text = IO.File.ReadAllText(file)
+        words = Process.Start(New ProcessStartInfo("pdftotext", "-bbox """ & file & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd()
         IO.File.Delete(file)
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
+        Assert.DoesNotMatch("/Rotate\s*[1-9]", text)
         Return System.Text.RegularExpressions.Regex.Matches(text, "/Type\s*/Page[^s]").Count
     End Function
 
@@ -135,6 +143,7 @@ Public Class PrintTests
                                End Sub)
         Assert.Equal(2, pages.Length)
         For Each p In pages
+            Assert.True(p.Image.Width > p.Image.Height, "preview page not landscape")
             Assert.True(Pixels(p.Image, 30, 60, 300, 60, False) > 20, "no test data")
             Assert.True(Pixels(p.Image, 100, 150, 720, 300, True) > 100, "no force-position curve")
             Assert.True(Pixels(p.Image, 100, 480, 720, 320, True) > 100, "no force-speed curve")
@@ -146,7 +155,7 @@ Public Class PrintTests
         Assert.Single(Preview(m))
     End Sub
 
-    ''' <summary>report_type 0: one page with a table row per test and the current graph.</summary>
+    ''' <summary>report_type 0: one page with a table row per test and the current graph; F12 prints the rows' names.</summary>
     <Fact>
     Public Sub SummaryPreviewIsOnePageWithBothTestsAndTheGraph()
         WithTwoTests(Sub(m)
@@ -157,6 +166,12 @@ Public Class PrintTests
                          Assert.True(Pixels(page, 30, 114, 200, 24, False) > 3, "no row for test 2")
                          Assert.Equal(0, Pixels(page, 30, 142, 200, 10, False))
                          Assert.True(Pixels(page, 100, 160, 720, 600, True) > 100, "no graph")
+                         Dim before = Pdfs(), words As String = Nothing
+                         Raise(m, "OnKeyDown", New KeyEventArgs(Keys.F12))
+                         Assert.Equal(1, NewPdfPages(before, words))
+                         For Each r As DataGridViewRow In m.grd.Rows
+                             Assert.Contains(">" & CStr(r.Cells("name").Value) & "<", words)
+                         Next
                      End Sub)
     End Sub
 
@@ -183,7 +198,12 @@ Public Class PrintTests
                          Assert.Equal(2, NewPdfPages(before))
 
                          Raise(m, "OnKeyDown", New KeyEventArgs(Keys.F12))
-                         Assert.Equal(2, NewPdfPages(before))
+                         Dim words As String = Nothing
+                         Assert.Equal(2, NewPdfPages(before, words))
+                         ' TEST DATA is drawn at 35, 70 hundredths of an inch: 25.2, 50.4 points.
+                         Dim at = System.Text.RegularExpressions.Regex.Match(words, "xMin=""([\d.]+)"" yMin=""([\d.]+)""[^>]*>TEST<").Groups
+                         Assert.InRange(Val(at(1).Value), 24, 27)
+                         Assert.InRange(Val(at(2).Value), 49, 52)
                          Dim g = m.curva.Image
                          Assert.True(Pixels(g, 0, 0, g.Width, g.Height, True) > 100, "main graph left blank")
                      End Sub)

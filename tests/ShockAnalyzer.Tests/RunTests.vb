@@ -297,6 +297,9 @@ Public Class RunTests
                    vfd_maxspeed_ms = 1000
                    Try
                        Setup(m, Sub(f)
+                                    ' A first opening swings the real-time filter up from 0, and the peak display shows that
+                                    ' speed for two clearing periods: a user calibrates once it is gone.
+                                    Ui.WaitFor(Function() max_peak_speed < 1000) : Ui.Pump(500) : Ui.WaitFor(Function() max_peak_speed < 1000)
                                     f.cmdCalibrateMax.PerformClick()
                                     Assert.Equal(msg(147), f.cmdCalibrateMax.Text)
                                     Assert.True(Ui.WaitFor(Function() f.cmdCalibrateMax.Text = "Calibrate", 30000), "calibrating")

@@ -298,7 +298,7 @@ Partial Friend Class frmMain
 			End If
 			
 			grd.Item("name", current_test).Value = nombre
-			nombre_antiguo = ""
+			grd.Item("name", current_test).Tag = Nothing
 			SaveTestFile()
 			
 		End With

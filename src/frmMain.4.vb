@@ -141,6 +141,8 @@ ErrorAtributos:
 		If VB.Right(resultado, 1) <> "\" Then resultado = resultado & "\"
 
 		row = grd.Rows(current_test)
+		' Only a renamed row replaces a file: the one under its name before the rename.
+		nombre_antiguo = row.Cells("name").Tag
 
 		If Dir(resultado & nombre_antiguo & ".shkx") <> "" Then
 			attributes = GetAttr(resultado & nombre_antiguo & ".shkx")
@@ -168,8 +170,9 @@ ErrorAtributos:
 			Next CA
 		Next f
 
-		' Clearing "changed" marks this row as saved.
+		' Clearing "changed" marks this row as saved, under its name.
 		row.Cells("changed").Value = ""
+		row.Cells("name").Tag = Nothing
 
 		estado.Panels(2).Text = msg(80)
 		FileClose(1)

@@ -567,12 +567,15 @@ Partial Friend Class frmMain
         ElseIf grd.Columns(e.ColumnIndex).Name = "coment" Then
             'abrir comentario
             Dim coment As String
-            ' Comments are stored with "|" in place of line feeds. Appending "" turns an empty
-            ' cell into an empty string.
-            coment = Replace(grd.Rows(e.RowIndex).Cells(e.ColumnIndex).Value, "|", vbLf) & ""
+            ' The cell holds the comment's lines joined by vbCrLf, as the loader puts them and
+            ' Cabecera saves them. Appending "" turns an empty cell into an empty string.
+            coment = grd.Rows(e.RowIndex).Cells(e.ColumnIndex).Value & ""
             frmComments.txtComments.Text = coment
+            ' The comment is edited through this dialog: the grid's own edit, which Mono starts on a
+            ' click on the current cell, is dropped so its old text is not committed later.
+            grd.CancelEdit()
             If frmComments.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-                grd.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = Replace(frmComments.txtComments.Text, vbLf, "|")
+                grd.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = Replace(Replace(frmComments.txtComments.Text, vbCrLf, vbLf), vbLf, vbCrLf)
                 cambios = True
                 grd_CellValidated(sender, e)
             End If
@@ -590,9 +593,10 @@ Partial Friend Class frmMain
         End If
     End Sub
 
-    ' The name the row has when an edit begins is the file SaveTestFile replaces, so a rename renames.
+    ' The row's name when its Name cell is first edited is kept in the cell's Tag until the row is
+    ' saved: the file that save replaces, so a rename renames.
     Private Sub grd_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles grd.CellBeginEdit
-        nombre_antiguo = grd("name", e.RowIndex).Value
+        If grd.Columns(e.ColumnIndex).Name = "name" AndAlso grd("name", e.RowIndex).Tag Is Nothing Then grd("name", e.RowIndex).Tag = grd("name", e.RowIndex).Value
     End Sub
 
     Private Sub grd_CellMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles grd.CellMouseUp

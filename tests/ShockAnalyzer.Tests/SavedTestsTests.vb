@@ -244,8 +244,10 @@ Public Class SavedTestsTests
 
     ''' <summary>
     ''' Grid edits: a comment typed in frmComments and a spring offset typed in its cell are kept, the
-    ''' graph redrawn, and with autosave the edited test (not another) is saved again; a name typed in its
-    ''' cell renames the file.
+    ''' graph redrawn, and with autosave the edited test (not another) is saved again, deleting no other
+    ''' test's file; a comment given on a second click of its cell stays; a name typed in its cell renames
+    ''' the file; a comment keeps its lines through the dialog; with autosave off, File > New saves a
+    ''' renamed test in place of its old file and another changed one under its own name.
     ''' </summary>
     <Fact>
     Public Sub GridEditsAreKeptAndSaved()
@@ -259,7 +261,7 @@ Public Class SavedTestsTests
                                              f.cmdOK.PerformClick()
                                          End Sub)
                Click(g, "coment", 0)
-               Assert.Equal("first|second", g("coment", 0).Value)
+               Assert.Equal("first" & vbCrLf & "second", g("coment", 0).Value)
                Assert.Contains(vbCrLf & "comments=first|second" & vbCrLf, Header("EDA"))
                g.Columns("spring_offset").Visible = True
                Click(g, "spring_offset", 0)
@@ -272,15 +274,42 @@ Public Class SavedTestsTests
                Assert.Equal("", g("changed", 0).Value)
                Assert.Contains(vbCrLf & "spring_offset= 7" & vbCrLf, Header("EDA"))
                Assert.Equal(b, File.ReadAllBytes("EDB.shkx"))
+               For Each comment In {"old", "rebuilt valve"}
+                   Ui.OnForm(Of frmComments)(Sub(f)
+                                                 f.txtComments.Text = comment
+                                                 f.cmdOK.PerformClick()
+                                             End Sub)
+                   Click(g, "coment", 1)
+               Next
+               Click(g, "name", 0)
+               Assert.True(File.Exists("EDA.shkx"))
+               Assert.Equal("rebuilt valve", g("coment", 1).Value)
+               Assert.Contains(vbCrLf & "comments=rebuilt valve" & vbCrLf, Header("EDB"))
                Click(g, "name", 1)
                g.BeginEdit(True)
                g.EditingControl.Text = "EDR"
                Click(g, "name", 0)
                Assert.Equal({True, False}, {File.Exists("EDR.shkx"), File.Exists("EDB.shkx")})
                Ui.ClearTests(m)
-               Open(m, "EDA")
+               Open(m, "EDA", "EDR")
                Assert.Equal("first" & vbCrLf & "second", g("coment", 0).Value)
                Assert.Equal(" 7", g("spring_offset", 0).Value)
+               Ui.OnForm(Of frmComments)(Sub(f) f.cmdOK.PerformClick())
+               Click(g, "coment", 0)
+               Assert.Contains(vbCrLf & "comments=first|second" & vbCrLf, Header("EDA"))
+               autosave = 0
+               Click(g, "name", 0)
+               g.BeginEdit(True)
+               g.EditingControl.Text = "EDN"
+               Click(g, "k", 1)
+               g.BeginEdit(True)
+               g.EditingControl.Text = "9"
+               Click(g, "name", 0)
+               Ui.Answer = "Yes"
+               m.mnNuevo.PerformClick()
+               autosave = 1
+               Assert.Equal({True, False, True}, {File.Exists("EDN.shkx"), File.Exists("EDA.shkx"), File.Exists("EDR.shkx")})
+               Assert.Contains(vbCrLf & "k=9" & vbCrLf, Header("EDR"))
            End Sub)
     End Sub
 

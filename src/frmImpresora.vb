@@ -13,6 +13,8 @@ Friend Class frmImpresora
     Private derecho As Boolean
 
     Private PrinterHeight, PrinterWidth As Integer
+    ' Mono's preview, Mono's printing and libgdiplus need the workarounds in Orientacion and doc_PrintPage.
+    Private ReadOnly enMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
     Private Sub frmImpresora_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         Me.cmdLandscape.Visible = False
         ChangeLanguage(Me)
@@ -34,9 +36,10 @@ Friend Class frmImpresora
     ''' Mono's preview draws each page on the paper as given and ignores Landscape, and Mono's
     ''' printing turns a landscape page itself and then asks CUPS to turn it again (pages 2 and
     ''' later come out turned). So landscape is asked for as the paper turned on its side, with
-    ''' Landscape off.
+    ''' Landscape off. Only under Mono: elsewhere Landscape is set from apaisado.
     ''' </summary>
     Private Sub Orientacion()
+        If Not enMono Then Me.doc.DefaultPageSettings.Landscape = apaisado : Exit Sub
         With Me.doc.DefaultPageSettings
             .Landscape = False
             If (.PaperSize.Width > .PaperSize.Height) <> (apaisado <> 0) Then .PaperSize = New System.Drawing.Printing.PaperSize(.PaperSize.PaperName, .PaperSize.Height, .PaperSize.Width)
@@ -67,8 +70,8 @@ Friend Class frmImpresora
         gr = e.Graphics
         ' libgdiplus places printed text in points but lines and boxes in hundredths of an inch, so
         ' the printer's page is drawn in points scaled to hundredths, where both agree. Mono keeps
-        ' one Graphics for all pages, so the scale is set anew on each.
-        If Not doc.PrintController.IsPreview Then gr.PageUnit = GraphicsUnit.Point : gr.ResetTransform() : gr.ScaleTransform(0.72!, 0.72!)
+        ' one Graphics for all pages, so the scale is set anew on each. Only under Mono.
+        If enMono AndAlso Not doc.PrintController.IsPreview Then gr.PageUnit = GraphicsUnit.Point : gr.ResetTransform() : gr.ScaleTransform(0.72!, 0.72!)
         ' PaperSize is given in portrait terms (hundredths of an inch), so width and height are
         ' swapped for landscape. On Letter paper that gives PrinterWidth 1100 and PrinterHeight
         ' 850.

@@ -426,6 +426,7 @@ Friend Class frmData
         tmrRPM.Enabled = True
         Me.Enabled = True
         Me.Visible = True
+		frmSpringTest_.Dispose()
 		frmSpringTest_ = Nothing
 	End Sub
 	
@@ -538,7 +539,7 @@ Friend Class frmData
 	End Sub
 	
 	Private Sub SaveFeatures()
-		Dim cont As Integer
+		Dim cont, saved As Integer
 		Dim item1 As String
 		Dim item2 As Integer
 		Dim item3 As String
@@ -561,9 +562,10 @@ Friend Class frmData
 			' An unset checkbox cell counts as 0.
 			item2 = IIf(grdFeatures.Rows(cont).Cells(2).Value, 1, 0)
 			If item1 <> "" Then
-				' Keys follow the row index and rows with no name are skipped. Loading stops at
-				' the first missing featureN key, so rows after such a gap are not read back.
-				SaveSetting("ShockAnalyzer20", "features", "feature" & cont, item1 & "|" & item3 & "|" & item2)
+				' Rows with no name are skipped and the keys are numbered without a gap, since
+				' loading stops at the first missing featureN key.
+				SaveSetting("ShockAnalyzer20", "features", "feature" & saved, item1 & "|" & item3 & "|" & item2)
+				saved += 1
 				test_comment = test_comment & item1 & ": " & item3 & vbCrLf
 				If item2 <> 0 Then
                     txt = txt & item3 & "_"
@@ -631,8 +633,8 @@ Friend Class frmData
     Private Sub grdFeatures_CurrentCellDirtyStateChanged(sender As Object, e As System.EventArgs) Handles grdFeatures.CurrentCellDirtyStateChanged
         If cargando Then Exit Sub
 
-        ' Only the fourth row commits its edit at once and saves.
-        If grdFeatures.CurrentRow.Index = 3 Then
+        ' A FileName tick commits its edit at once and saves.
+        If grdFeatures.CurrentCell.ColumnIndex = colFilename.Index Then
             grdFeatures.CommitEdit(DataGridViewDataErrorContexts.Commit)
             SaveFeatures()
         End If

@@ -118,6 +118,7 @@ Friend Class frmImpresora
                 MsgBox(Err.Description, MsgBoxStyle.OKOnly + MsgBoxStyle.Exclamation)
             End If
             gr.DrawImage(picImp, 0, 0)
+            picImp.Dispose()
             On Error GoTo 0
         End If
 
@@ -136,6 +137,7 @@ Friend Class frmImpresora
         Call frmMain.DefInstance.DrawAll(miImage, True, -1)
 
         gr.DrawImage(miImage, LeftCol1, currentY)
+        miImage.Dispose()
 
     End Sub
     ''' <summary>
@@ -177,6 +179,7 @@ Friend Class frmImpresora
                 MsgBox(Err.Description, MsgBoxStyle.OKOnly + MsgBoxStyle.Exclamation)
             End If
             gr.DrawImage(picImp, 0, 0)
+            picImp.Dispose()
             On Error GoTo 0
         End If
 
@@ -227,6 +230,7 @@ Friend Class frmImpresora
         gr.DrawString(str_force, fnt, Brushes.Black, LeftCol1, currentY)
         gr.DrawString("Force vs Speed", fnt, Brushes.Black, LeftCol1 + miImage.Width, currentY, format)
         currentY += offset_y
+        miImage.Dispose()
         miImage = New Bitmap(CInt(PrinterWidth * 0.9), CInt(Math.Abs(yLength) / 2.2))
         modo = 2
         Call frmMain.DefInstance.DrawAll(Nothing, False, test)
@@ -236,6 +240,7 @@ Friend Class frmImpresora
         format.Alignment = StringAlignment.Center
         gr.DrawString("[" & str_pos & "/s]", fnt, Brushes.Black, LeftCol1 + miImage.Width / 2, currentY, format)
         currentY += offset_y
+        miImage.Dispose()
 
 
         todas_las_zonas = False
@@ -499,6 +504,8 @@ Friend Class frmImpresora
         ' Mono's preview leaves its preview controller on the document; print to the printer.
         doc.PrintController = New System.Drawing.Printing.StandardPrintController
         ppv.Document.Print()
+        ' A printer that fails is told, as a failed orientation is above.
+        If Err.Number Then MsgBox(Err.Description, MsgBoxStyle.OKOnly + MsgBoxStyle.Critical)
 
     End Sub
 

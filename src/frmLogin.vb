@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Changes the logged user. The operator needs no password; the engineer and the administrator
-''' need the one saved in the settings (empty until it is changed). A right password sets user
-''' and closes with OK; a wrong one leaves user as it was. Cancel changes nothing.
+''' need the one saved, hashed, in the settings (empty until it is changed). A right password
+''' sets user and closes with OK; a wrong one leaves user as it was. Cancel changes nothing.
 ''' </summary>
 Public Class frmLogin
 
@@ -37,7 +37,7 @@ Public Class frmLogin
             clave = GetSetting("ShockAnalyzer20", "admin", "administrator")
         End If
 
-        If nuevo = P_USER.OPE OrElse txtPassword.Text = clave Then
+        If nuevo = P_USER.OPE OrElse CheckPassword(txtPassword.Text, clave) Then
             user = nuevo
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Else

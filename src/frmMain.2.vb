@@ -71,6 +71,7 @@ Partial Friend Class frmMain
 		chkWidth.Enabled = modo = mode.FVP Or modo = mode.FV
 		chkAverage.Enabled = modo = mode.FP Or modo = mode.FVP Or modo = mode.FV
 		
+		If pv IsNot Nothing Then pv.Dispose() : py.Dispose()
 		pv = New System.Drawing.Pen(ColorTranslator.FromOle(dotlines_color))
 		py = New System.Drawing.Pen(ColorTranslator.FromOle(temp_color))
 		
@@ -521,7 +522,10 @@ Partial Friend Class frmMain
 						Try
 							commsDLL.COMM_Output("R")
 						Catch ex As Exception
-							
+							' The machine did not start: the test ends here, as if stopped at once.
+							MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+							Call FinalEnsayo()
+							Exit Sub
 						End Try
 					End If
 					
@@ -588,7 +592,7 @@ Partial Friend Class frmMain
 		' The finished test is always the last grid row, so values are written to row total_tests
 		' - 1.
 		With (grd.Rows.Item(current_test))
-			.Cells.Item("Tmax").Value = myFormat(tiempo, 2)
+			.Cells.Item("Time").Value = myFormat(tiempo, 2)
 			.Cells.Item("length").Value = counter
 			.Cells.Item("changed").Value = "*"
 			

@@ -19,11 +19,14 @@ Partial Friend Class frmMain
         sf.Alignment = StringAlignment.Far
         ' Bitmap throws on zero width or height, so the sub exits before creating one.
         If curva.Width = 0 Or curva.Height = 0 Then Exit Sub
-        If IsNothing(im) Then curva.Image = New Bitmap(curva.Width, curva.Height) : im = curva.Image
+        If IsNothing(im) Then
+            If curva.Image IsNot Nothing Then curva.Image.Dispose()
+            curva.Image = New Bitmap(curva.Width, curva.Height) : im = curva.Image
+        End If
         If im.Width = 0 Or im.Height = 0 Then Exit Sub
         Dim g As Graphics = Graphics.FromImage(im), font As Font = New Font("Times", 8.25, FontStyle.Regular) ' contextos de dibujo
         ' Exits while a file is loading. CargarEnsayo clears cargando before it redraws.
-        If cargando Then Exit Sub
+        If cargando Then g.Dispose() : font.Dispose() : Exit Sub
         Me.Cursor = Cursors.WaitCursor
         ' En este caso dibujado directo con interpolacion linear entre puntos dibujados
         If should_I_do_Average() Or modo = 5 Then grosor = thickness Else grosor = 1
@@ -43,7 +46,7 @@ Partial Friend Class frmMain
             Me.CalcScales()
         End If
         ' A zero scaleX would make the For step below zero, and the loop would never end.
-        If scaleX = 0 Then Exit Sub
+        If scaleX = 0 Then g.Dispose() : font.Dispose() : Me.Cursor = Cursors.Default : Exit Sub
         Dim posY As Single
         ' DIBUJAR LAS LINEAS VERTICALES Y LOS NUMEROS
         brox = New SolidBrush(ColorTranslator.FromOle(dotlines_color))
@@ -93,6 +96,7 @@ Partial Friend Class frmMain
                 pos2 += step_cell
             Next posY
             g.DrawString(str_force, font, bforce, ml, oy - 7, sf)
+            bforce.Dispose()
             ' dibujamos los numeros para las lineas horizontales de pos, velocidad y aceleracion
             If modo = 3 Or modo = 4 Then
                 If imprimiendo Then aa = Brushes.DarkOrange Else canal_ = 0 : aa = New SolidBrush(ColorTranslator.FromOle(ColorCanal(canal_, 1)))
@@ -105,6 +109,7 @@ Partial Friend Class frmMain
                     pos2 += step_pos
                 Next posY
                 g.DrawString(IIf(modo = 4, str_speed, str_pos), font, aa, im.Width - 10, oy - 7, sf)
+                If Not imprimiendo Then aa.Dispose()
             End If
         End If
         If chkThermocouple.Checked Then
@@ -120,6 +125,7 @@ Partial Friend Class frmMain
                 postemp += step_temp
             Next posY
             g.DrawString(str_temp, font, aa, im.Width - 40, oy - 7, sf)
+            aa.Dispose()
         End If
         ' DIBUJAMOS LAS LINEAS CENTRALES
         If chkThermocouple.Checked Then
@@ -128,7 +134,7 @@ Partial Friend Class frmMain
             g.DrawLine(pv, ml, oy, im.Width - ml, oy)
         End If
         Me.DrawGraphs(im, g, dibujar, solo_ensayo_numero_)
-        g.Dispose()
+        g.Dispose() : font.Dispose() : brox.Dispose()
         Me.Cursor = System.Windows.Forms.Cursors.Default
     End Sub
 
@@ -230,6 +236,7 @@ Partial Friend Class frmMain
                         ' With MultiSpeedColour set, each speed step offsets the colour index, so
                         ' every step gets its own pen colours.
                         If MultiSpeedColour <> 0 Then cual_ += M
+                        pr.Dispose() : pa.Dispose()
                         pr = New Pen(ColorTranslator.FromOle(ColorCanal(cual_, 0)), grosor)
                         pa = New Pen(ColorTranslator.FromOle(ColorCanal(cual_, 1)), grosor)
                     End If
@@ -379,65 +386,71 @@ Partial Friend Class frmMain
         ext = LCase(VB.Right(filename, 5))
         If ext <> ".shkx" Then Exit Sub
         ' PROCESAMIENTO DEL ENSAYO EN SI CON LAS TRES VARIBLES DE POSICION, FUERZA Y VELOCIDAD (temperatura no todavia)
-        current_test = total_tests : FileOpen(1, filename, OpenMode.Binary) ' Abrimos archivos y cargamos los datos 
-        If LCase(VB.Right(camino2, 5)) = ".shkx" Then camino2 = VB.Left(camino2, Len(camino2) - 5)
-        r = Me.añadirEnsayo(UCase(camino2))
-        cargando = True : r.Cells("date").Value = CStr(FileDateTime(filename))
-        counter = 0
-        id = 0
-        ' The text header is read byte by byte until byte 35 or end of file. CR and LF end each
-        ' "name=value" line.
-        Do Until EOF(1) Or id = 35
-            FileGet(1, id)
-            If id <> 10 And id <> 13 Then
-                nombre = nombre & Chr(id)
-            Else
-                parse(nombre, valor, "=")
-                ' Val only accepts a dot as the decimal separator, so commas are converted first.
-                valor = Replace(valor, ",", ".")
-                nombre = LCase(nombre)
-                If nombre <> "" Then
-                    Select Case nombre
-                        Case "max_time" : r.Cells("time").Value = valor
-                        Case "max_speed" : r.Cells("Vmax").Value = valor
-                        Case "max_force", "ften" : r.Cells("Ften").Value = valor
-                        Case "fcom" : r.Cells("Fcom").Value = valor
-                        Case "max_temp" : r.Cells("tmax").Value = valor
-                        Case "k" : r.Cells("k").Value = valor
-                        Case "type" : r.Cells("type").Value = valor
-                        Case "comments" : r.Cells("coment").Value = Replace(valor, "|", vbCrLf)
-                        Case "datetime" : r.Cells("date").Value = valor
-                        Case "multi" : r.Cells("multi").Value = valor
-                        Case "direction" : r.Cells("direction").Value = valor
-                        ' Both spellings of the key are accepted.
-                        Case "length", "lenght" : r.Cells("length").Value = Val(valor) : test_length = Val(valor)
-                        ' Per-test spring values are stored by row index, so the arrays must
-                        ' already have room for current_test.
-                        Case "spring_slope" : test_spring_slope = Val(valor) : spring_slopes(current_test) = test_spring_slope : r.Cells("spring_slope").Value = Str(ToUserUnits(test_spring_slope, UT.SLOPE))
-                        Case "spring_offset" : test_spring_offset = Val(valor) : spring_offsets(current_test) = test_spring_offset : r.Cells("spring_offset").Value = Str(ToUserUnits(test_spring_offset, UT.FORCE))
-                        Case "lmax" : r.Cells("Lmax").Value = valor : test_max_length = Val(valor)
-                        Case "lmin" : r.Cells("Lmin").Value = valor : test_min_length = Val(valor)
-                        Case "center" : r.Cells("center").Value = valor : test_center = Val(valor)
-                    End Select
+        Try
+            current_test = total_tests : FileOpen(1, filename, OpenMode.Binary) ' Abrimos archivos y cargamos los datos 
+            If LCase(VB.Right(camino2, 5)) = ".shkx" Then camino2 = VB.Left(camino2, Len(camino2) - 5)
+            r = Me.añadirEnsayo(UCase(camino2))
+            cargando = True : r.Cells("date").Value = CStr(FileDateTime(filename))
+            counter = 0
+            id = 0
+            ' The text header is read byte by byte until byte 35 or end of file. CR and LF end each
+            ' "name=value" line.
+            Do Until EOF(1) Or id = 35
+                FileGet(1, id)
+                If id <> 10 And id <> 13 Then
+                    nombre = nombre & Chr(id)
+                Else
+                    parse(nombre, valor, "=")
+                    nombre = LCase(nombre)
+                    ' Val only accepts a dot as the decimal separator, so commas in the numbers are
+                    ' converted first; the comments are text and keep theirs.
+                    If nombre <> "comments" Then valor = Replace(valor, ",", ".")
+                    If nombre <> "" Then
+                        Select Case nombre
+                            Case "max_time" : r.Cells("time").Value = valor
+                            Case "max_speed" : r.Cells("Vmax").Value = valor
+                            Case "max_force", "ften" : r.Cells("Ften").Value = valor
+                            Case "fcom" : r.Cells("Fcom").Value = valor
+                            Case "max_temp" : r.Cells("tmax").Value = valor
+                            Case "k" : r.Cells("k").Value = valor
+                            Case "type" : r.Cells("type").Value = valor
+                            Case "comments" : r.Cells("coment").Value = Replace(valor, "|", vbCrLf)
+                            Case "datetime" : r.Cells("date").Value = valor
+                            Case "multi" : r.Cells("multi").Value = valor
+                            Case "direction" : r.Cells("direction").Value = valor
+                            ' Both spellings of the key are accepted.
+                            Case "length", "lenght" : r.Cells("length").Value = Val(valor) : test_length = Val(valor)
+                            ' Per-test spring values are stored by row index, so the arrays must
+                            ' already have room for current_test.
+                            Case "spring_slope" : test_spring_slope = Val(valor) : spring_slopes(current_test) = test_spring_slope : r.Cells("spring_slope").Value = Str(ToUserUnits(test_spring_slope, UT.SLOPE))
+                            Case "spring_offset" : test_spring_offset = Val(valor) : spring_offsets(current_test) = test_spring_offset : r.Cells("spring_offset").Value = Str(ToUserUnits(test_spring_offset, UT.FORCE))
+                            Case "lmax" : r.Cells("Lmax").Value = valor : test_max_length = Val(valor)
+                            Case "lmin" : r.Cells("Lmin").Value = valor : test_min_length = Val(valor)
+                            Case "center" : r.Cells("center").Value = valor : test_center = Val(valor)
+                        End Select
+                    End If
+                    nombre = ""
                 End If
-                nombre = ""
-            End If
-        Loop
-        ' Room for maxLengthTime × 1000 samples in each of three channels.
-        ReDim canal(maxLengthTime * 1000, 3)
-        ReDim averages(average_interp, 2)
-        Dim row_ As Short = 0
-        Do
-            ' Data is stored channel by channel: all test_length samples of channel 0, then
-            ' channel 1, then channel 2. A short file leaves the remaining cells as they were.
-            For counter = 0 To test_length - 1
-                If Loc(1) + 4 > LOF(1) Then Exit For
-                FileGet(1, canal(counter, row_))
-            Next
-            row_ += 1
-        Loop Until row_ > 2
-        r.Cells("length").Value = test_length
-        FileClose(1) ' cerramos el archivo abierto en shkx
+            Loop
+            ' Room for maxLengthTime × 1000 samples in each of three channels.
+            ReDim canal(maxLengthTime * 1000, 3)
+            ReDim averages(average_interp, 2)
+            Dim row_ As Short = 0
+            Do
+                ' Data is stored channel by channel: all test_length samples of channel 0, then
+                ' channel 1, then channel 2. A short file leaves the remaining cells as they were.
+                For counter = 0 To test_length - 1
+                    If Loc(1) + 4 > LOF(1) Then Exit For
+                    FileGet(1, canal(counter, row_))
+                Next
+                row_ += 1
+            Loop Until row_ > 2
+            r.Cells("length").Value = test_length
+            FileClose(1) ' cerramos el archivo abierto en shkx
+        Catch
+            ' A file that can't be read leaves no handle open nor loading set.
+            FileClose(1) : cargando = False : Throw
+        End Try
         ' cargando is cleared before analysing and drawing, because DrawAll exits while it is set.
         cargando = False : Me.Update_Test_at_Collection()
         AnalizarMaxMinTest() : r.Cells("Lmax").Value = max_position : r.Cells("Lmin").Value = min_position

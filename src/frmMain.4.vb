@@ -46,7 +46,8 @@ Partial Friend Class frmMain
 	End Function
 
 	Public Overloads Sub SaveTestFile_MULTI()
-		Dim CA As Short
+		' Long keeps the sample counter from overflowing when a test has more than 32767 samples.
+		Dim CA As Long
 		Dim f As Short
 		Dim r As Short
 
@@ -82,7 +83,10 @@ Partial Friend Class frmMain
 
 		' Only the previous single-test file name is cleared above, and the multi file gets the
 		' "_MULTI" suffix. If the operator answers No to the read-only prompt, nothing is written.
+		' Binary mode does not truncate, so an older file of the same name is deleted first.
+		If Dir(resultado & row.Cells("name").Value & "_MULTI.shkx") <> "" Then Kill(resultado & row.Cells("name").Value & "_MULTI.shkx")
 		FileOpen(1, resultado & row.Cells("name").Value & "_MULTI.shkx", OpenMode.Binary, OpenAccess.Write)
+		On Error GoTo ErrorEscritura
 
 		' Only the current test's header is written, even though every row's samples follow it.
 		FilePut(1, Cabecera)
@@ -115,6 +119,11 @@ Partial Friend Class frmMain
 		Exit Sub
 ErrorAtributos:
 		MsgBox(msg(66), MsgBoxStyle.Exclamation)
+		Exit Sub
+		' A failed write closes the file, so the next save can open it again, and is passed on.
+ErrorEscritura:
+		FileClose(1)
+		Throw Err.GetException()
 	End Sub
 
 
@@ -155,7 +164,10 @@ ErrorAtributos:
 			Kill(resultado & nombre_antiguo & ".shkx")
 		End If
 
+		' Binary mode does not truncate, so an older file of the same name is deleted first.
+		If Dir(resultado & row.Cells("name").Value & ".shkx") <> "" Then Kill(resultado & row.Cells("name").Value & ".shkx")
 		FileOpen(1, resultado & row.Cells("name").Value & ".shkx", OpenMode.Binary, OpenAccess.Write)
+		On Error GoTo ErrorEscritura
 
 		FilePut(1, Cabecera)
 
@@ -180,6 +192,11 @@ ErrorAtributos:
 		Exit Sub
 ErrorAtributos:
 		MsgBox(msg(66), MsgBoxStyle.Exclamation)
+		Exit Sub
+		' A failed write closes the file, so the next save can open it again, and is passed on.
+ErrorEscritura:
+		FileClose(1)
+		Throw Err.GetException()
 	End Sub
 	Private Overloads Function añadirEnsayo(ByRef nombre As String) As DataGridViewRow
 		Dim current_row As DataGridViewRow

@@ -207,6 +207,7 @@ Partial Friend Class frmMain
             init_averages()
 
             ' los pens los saco a partir del fichero de configuracion (ciclos)
+            pr.Dispose() : pa.Dispose()
             pr = New Pen(ColorTranslator.FromOle(ColorCanal(current_test, 0)), grosor)
             pa = New Pen(ColorTranslator.FromOle(ColorCanal(current_test, 1)), grosor)
         End With
@@ -414,7 +415,9 @@ Partial Friend Class frmMain
     End Sub
     Private Function EnsayoVacio() As Boolean
         Dim sumas, max_, factor As Single
-        ' Only column 0 of canal is read, over rows 1 to test_length.
+        ' Only column 0 of canal is read, over rows 1 to test_length: a test is empty when their
+        ' mean stays under a fifth of their maximum.
+        factor = test_length
         For i As Integer = 1 To test_length
             sumas = sumas + canal(i, 0)
             If canal(i, 0) > max_ Then max_ = canal(i, 0)

@@ -23,8 +23,8 @@ Partial Friend Class frmMain
         Dim analysing As Boolean = Not draw ' draw may be cleared below
         Dim reset_value As Double
 
-        ' Start of a new sample: the position stages are seeded with the first reading so the
-        ' filter does not ramp up from zero.
+        ' Start of a new sample: the position and force stages are seeded with the first readings
+        ' so the filters neither ramp up from zero nor keep an earlier test's readings.
         If primero And current_loop = 0 Then 'se empieza una nueva muestra
             bc = filter_size
             offset_force = 0
@@ -37,6 +37,7 @@ Partial Friend Class frmMain
             bg = 0
             For i As Integer = 0 To filter_size
                 val(i) = canal(counter, 0)
+                val_f(i) = canal(counter, 1)
             Next i
         End If
 
@@ -295,7 +296,7 @@ Partial Friend Class frmMain
             resetDibuja = False
         End If
         If visible Then
-            If modo = 3 Or modo = 4 Then
+            If (modo = 3 Or modo = 4) And Not gr Is Nothing Then
                 If zona Then
                     If change Then
                         gr.DrawLine(Pens.Gold, last_x, last_yv, x, yv)
@@ -562,7 +563,7 @@ Partial Friend Class frmMain
     Private Sub grd_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grd.CellClick
         If cargando Then Exit Sub
         If e.ColumnIndex > 0 AndAlso grd.Columns(e.ColumnIndex).Name = "view_speed" Then
-        ElseIf e.ColumnIndex < 0 Then
+        ElseIf e.ColumnIndex < 0 Or e.RowIndex < 0 Then
             Exit Sub
         ElseIf grd.Columns(e.ColumnIndex).Name = "coment" Then
             'abrir comentario
@@ -761,6 +762,7 @@ Partial Friend Class frmMain
             Exit Sub
         End If
         For i = inicio To final - 1
+            vx = ToUserUnits(canal(i, 0), UT.POS)
             vy = ToUserUnits(canal(i, 1) * IIf(invert_cell, -1, 1), UT.FORCE)
             sx += vx
             sy += vy
@@ -803,8 +805,8 @@ Partial Friend Class frmMain
                         SaveTestFile()
                 End Select
             End If
-            ' Only a positive selection stops after checking one row.
-            If selected > 0 Then
+            ' A selection stops after checking its one row.
+            If selected >= 0 Then
                 ComprobarCambios = True
                 Exit Function
             End If

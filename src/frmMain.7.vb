@@ -54,41 +54,44 @@ Partial Friend Class frmMain
         End Try
 
 
-        Print(1, Cabecera() & ControlChars.NewLine)
-        Print(1, ControlChars.NewLine)
-        Print(1, "SAMPLE" & separator & "POSITION" & separator & "SPEED (" & str_speed & ")" & separator & "FORCE (" & str_force & ")" & separator & "TEMP (" & str_temp & ")" & ControlChars.NewLine)
-        row = grd.Rows(current_test)
+        Try
+            Print(1, Cabecera() & ControlChars.NewLine)
+            Print(1, ControlChars.NewLine)
+            Print(1, "SAMPLE" & separator & "POSITION" & separator & "SPEED (" & str_speed & ")" & separator & "FORCE (" & str_force & ")" & separator & "TEMP (" & str_temp & ")" & ControlChars.NewLine)
+            row = grd.Rows(current_test)
 
-        StartTestProcess(False)
-        count_speed = 0
-        v = AnguloInicial()
-        rpm_value = 1
-        speed = CalculaVelocidad(rpm_value, v)
-        v = v + inc_ang
-        For i = 0 To test_length - 1
-            For exportIteration = 0 To 4
-                Select Case exportIteration
-                    Case 0
-                        Print(1, CStr(count_speed) & separator)
-                        count_speed = count_speed + 1
-                    Case 1
-                        Print(1, CStr(canal(i, 0)) & separator)
-                    Case 2
-                        ' From the second sample on, speed is the position change over one sample
-                        ' period with delta_time in milliseconds: 0.5 over 2 ms gives 250 per
-                        ' second. Sample 0 keeps the value computed from the start angle.
-                        If i > 0 Then speed = CSng((canal(i, 0) - canal(i - 1, 0)) / (delta_time / 1000))
-                        Print(1, CStr(speed) & separator)
-                    Case 3
-                        Print(1, CStr(ToUserUnits(canal(i, 1), UT.FORCE)) & separator)
-                    Case 4
-                        Print(1, CStr(ToUserUnits(canal(i, 2), UT.TEMP)) & ControlChars.NewLine)
-                End Select
-            Next exportIteration
-        Next i
+            StartTestProcess(False)
+            count_speed = 0
+            v = AnguloInicial()
+            rpm_value = 1
+            speed = CalculaVelocidad(rpm_value, v)
+            v = v + inc_ang
+            For i = 0 To test_length - 1
+                For exportIteration = 0 To 4
+                    Select Case exportIteration
+                        Case 0
+                            Print(1, CStr(count_speed) & separator)
+                            count_speed = count_speed + 1
+                        Case 1
+                            Print(1, CStr(canal(i, 0)) & separator)
+                        Case 2
+                            ' From the second sample on, speed is the position change over one sample
+                            ' period with delta_time in milliseconds: 0.5 over 2 ms gives 250 per
+                            ' second. Sample 0 keeps the value computed from the start angle.
+                            If i > 0 Then speed = CSng((canal(i, 0) - canal(i - 1, 0)) / (delta_time / 1000))
+                            Print(1, CStr(speed) & separator)
+                        Case 3
+                            Print(1, CStr(ToUserUnits(canal(i, 1), UT.FORCE)) & separator)
+                        Case 4
+                            Print(1, CStr(ToUserUnits(canal(i, 2), UT.TEMP)) & ControlChars.NewLine)
+                    End Select
+                Next exportIteration
+            Next i
 
 
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
 
         MsgBox("Export Excel OK", MsgBoxStyle.Information)
     End Sub
@@ -159,76 +162,80 @@ Partial Friend Class frmMain
 
         ' Each bin is the sum over all accumulated passes divided by the number of passes that hit
         ' it: mSpeed 300 over 3 passes gives 100. Bins with no hits, and index 0, stay 0.
-        For i = 1 To average_interp
-            If vueltas_pos(i) > 0 Then
-                out_speed(i) = ToUserUnits(Me.mSpeed(i) / vueltas_pos(i), UT.VEL)
-                out_force(i) = Me.mForce(i) / vueltas_pos(i)
-            End If
-        Next
+        Try
+            For i = 1 To average_interp
+                If vueltas_pos(i) > 0 Then
+                    out_speed(i) = ToUserUnits(Me.mSpeed(i) / vueltas_pos(i), UT.VEL)
+                    out_force(i) = Me.mForce(i) / vueltas_pos(i)
+                End If
+            Next
 
-        modo = old_mode
-        Average = old_Average
-        stretch = old_stretch
+            modo = old_mode
+            Average = old_Average
+            stretch = old_stretch
 
-        For exportIteration = 1 To 2
-            i = 0
-            If exportIteration = 1 Then
-                FilePut(1, "SPEED" & Chr(9) & "FORCE" & ControlChars.NewLine)
-                FilePut(1, str_speed & Chr(9) & str_force & " (" & msg(143) & ")" & ControlChars.NewLine)
-                ' Moves i to the first sample where speed turns from zero or negative to positive.
-                ' out_speed(0) is never filled, so at least one sample is skipped. The loop has no
-                ' bound, so out_speed must contain such a change.
-                Do Until (L_speed <= 0 And out_speed(i) > 0)
-                    L_speed = out_speed(i)
-                    p_force = out_force(i)
-                    i = i + 1
+            For exportIteration = 1 To 2
+                i = 0
+                If exportIteration = 1 Then
+                    FilePut(1, "SPEED" & Chr(9) & "FORCE" & ControlChars.NewLine)
+                    FilePut(1, str_speed & Chr(9) & str_force & " (" & msg(143) & ")" & ControlChars.NewLine)
+                    ' Moves i to the first sample where speed turns from zero or negative to positive.
+                    ' out_speed(0) is never filled, so at least one sample is skipped. The loop has no
+                    ' bound, so out_speed must contain such a change.
+                    Do Until (L_speed <= 0 And out_speed(i) > 0)
+                        L_speed = out_speed(i)
+                        p_force = out_force(i)
+                        i = i + 1
+                    Loop
+                Else
+                    FilePut(1, "SPEED" & Chr(9) & "FORCE" & ControlChars.NewLine)
+                    FilePut(1, str_speed & Chr(9) & str_force & " (" & msg(144) & ")" & ControlChars.NewLine)
+                    ' Same search for a change from positive to zero or negative.
+                    Do Until (L_speed > 0 And out_speed(i) <= 0)
+                        L_speed = out_speed(i)
+                        p_force = out_force(i)
+                        i = i + 1
+                    Loop
+                End If
+                index = 0
+                current_loop = 0
+                ' The first target interpolates from a zero speed and zero force baseline.
+                p_force = 0
+                L_speed = 0
+                ' Targets are taken in order until the end of speed_data or its first non-positive
+                ' entry.
+                Do While index < speed_data.GetLength(0) AndAlso speed_data(index) > 0
+                    ' The second pass negates the speed so negative speeds are compared against the
+                    ' positive targets. Each wrap past test_sensor_length restarts at 1, and after two
+                    ' wraps without reaching the target the pass ends.
+                    Do While (IIf(exportIteration = 1, out_speed(i), -out_speed(i)) < speed_data(index)) And current_loop < 2
+                        L_speed = out_speed(i)
+                        p_force = out_force(i)
+                        i = i + 1
+                        If i > test_sensor_length Then
+                            i = 1
+                            current_loop = current_loop + 1
+                        End If
+                    Loop
+                    If current_loop = 2 Then Exit Do
+                    ' Linear interpolation between the previous and current averaged sample. With
+                    ' target 0.5, previous 0.4 and current 0.6 the fraction is 0.5, so the force is
+                    ' halfway between p_force and out_force(i). Abs lets the same formula serve the
+                    ' negative speeds of the second pass.
+                    fraction = (speed_data(index) - System.Math.Abs(L_speed)) / System.Math.Abs((out_speed(i) - L_speed))
+                    force = (out_force(i) - p_force) * fraction + p_force
+                    ' Str always writes a period as the decimal mark and puts a leading space before
+                    ' non-negative numbers.
+                    FilePut(1, Str(ToUserUnits(speed_data(index), UT.VEL)) & Chr(9) & Str(force) & Chr(9))
+                    FilePut(1, ControlChars.NewLine)
+                    index = index + 1
                 Loop
-            Else
-                FilePut(1, "SPEED" & Chr(9) & "FORCE" & ControlChars.NewLine)
-                FilePut(1, str_speed & Chr(9) & str_force & " (" & msg(144) & ")" & ControlChars.NewLine)
-                ' Same search for a change from positive to zero or negative.
-                Do Until (L_speed > 0 And out_speed(i) <= 0)
-                    L_speed = out_speed(i)
-                    p_force = out_force(i)
-                    i = i + 1
-                Loop
-            End If
-            index = 0
-            current_loop = 0
-            ' The first target interpolates from a zero speed and zero force baseline.
-            p_force = 0
-            L_speed = 0
-            ' Targets are taken in order until the end of speed_data or its first non-positive
-            ' entry.
-            Do While index < speed_data.GetLength(0) AndAlso speed_data(index) > 0
-                ' The second pass negates the speed so negative speeds are compared against the
-                ' positive targets. Each wrap past test_sensor_length restarts at 1, and after two
-                ' wraps without reaching the target the pass ends.
-                Do While (IIf(exportIteration = 1, out_speed(i), -out_speed(i)) < speed_data(index)) And current_loop < 2
-                    L_speed = out_speed(i)
-                    p_force = out_force(i)
-                    i = i + 1
-                    If i > test_sensor_length Then
-                        i = 1
-                        current_loop = current_loop + 1
-                    End If
-                Loop
-                If current_loop = 2 Then Exit Do
-                ' Linear interpolation between the previous and current averaged sample. With
-                ' target 0.5, previous 0.4 and current 0.6 the fraction is 0.5, so the force is
-                ' halfway between p_force and out_force(i). Abs lets the same formula serve the
-                ' negative speeds of the second pass.
-                fraction = (speed_data(index) - System.Math.Abs(L_speed)) / System.Math.Abs((out_speed(i) - L_speed))
-                force = (out_force(i) - p_force) * fraction + p_force
-                ' Str always writes a period as the decimal mark and puts a leading space before
-                ' non-negative numbers.
-                FilePut(1, Str(ToUserUnits(speed_data(index), UT.VEL)) & Chr(9) & Str(force) & Chr(9))
-                FilePut(1, ControlChars.NewLine)
-                index = index + 1
-            Loop
-            FilePut(1, "----------------------------" & ControlChars.NewLine)
-        Next exportIteration
-        FileClose(1)
+                FilePut(1, "----------------------------" & ControlChars.NewLine)
+            Next exportIteration
+        Finally
+            ' A failed write still closes the file, so the next export can open it.
+            FileClose(1)
+        End Try
 
         MsgBox("Export Speed OK", MsgBoxStyle.Information)
     End Sub
@@ -455,98 +462,105 @@ err1:
         Dim reader As System.IO.StreamReader
 
         reader = New System.IO.StreamReader(filename)
-        If VB.LCase(VB.Right(strTest, 4)) = ".csv" Then strTest = VB.Left(strTest, Len(strTest) - 4)
+        Try
+            If VB.LCase(VB.Right(strTest, 4)) = ".csv" Then strTest = VB.Left(strTest, Len(strTest) - 4)
 
-        row = añadirEnsayo(UCase(strTest))
-        cargando = True
-        counter = 0
+            row = añadirEnsayo(UCase(strTest))
+            cargando = True
+            counter = 0
 
-        strFichero = CStr(0)
-        Dim position As Integer = -1, force As Integer = -1, sample As Integer = -1
-        Dim multi As Integer = -1, offset_force As Integer = -1
-        Dim offset As Integer = 0
+            strFichero = CStr(0)
+            Dim position As Integer = -1, force As Integer = -1, sample As Integer = -1
+            Dim multi As Integer = -1, offset_force As Integer = -1
+            Dim offset As Integer = 0
 
-        Dim mylines As String
+            Dim mylines As String
 
 
-        mylines = reader.ReadLine()
-        line = mylines
-        line = line.Replace(" ", "")
-
-        'obtener la posicion de cada parametro 
-        j = 0
-        ' As used here, parse leaves the first field in line and the rest in stramp. A field is
-        ' read only while a semicolon follows it, so the last column needs a trailing semicolon.
-        ' At most 15 columns are read.
-        Do While j < 15 And InStr(line, ";") > 0
-            parse(line, stramp, ";")
-            Select Case line
-                ' Unknown column names are ignored. A missing column keeps -1 and never matches a
-                ' field index.
-                Case "t"
-                    sample = j
-                Case "pos"
-                    position = j
-                Case "force"
-                    force = j
-                Case "multi"
-                    multi = j
-                Case "offset_force"
-                    offset_force = j
-            End Select
-            line = stramp
-            j = j + 1
-        Loop
-        i = 0
-        Do While reader.Peek >= 0
             mylines = reader.ReadLine()
             line = mylines
             line = line.Replace(" ", "")
+
+            'obtener la posicion de cada parametro 
             j = 0
+            ' As used here, parse leaves the first field in line and the rest in stramp. A field is
+            ' read only while a semicolon follows it, so the last column needs a trailing semicolon.
+            ' At most 15 columns are read.
             Do While j < 15 And InStr(line, ";") > 0
                 parse(line, stramp, ";")
-                Select Case j
-                    Case sample
-                        canal(i, 2) = CSng(Val(line))
-                    Case position
-                        canal(i, 0) = CSng(Val(line))
-                    Case force
-                        canal(i, 1) = CSng(Val(line) - offset)
-                    Case multi
-                        ' Commas become semicolons so the list can be split per entry below. The
-                        ' value from the last row wins.
-                        line = line.Replace(",", ";")
-                        row.Cells("multi").Value = line
-                    Case offset_force
-                        offset = CInt(Val(line))
-                        canal(i, 1) = canal(i, 1) - offset
+                Select Case line
+                    ' Unknown column names are ignored. A missing column keeps -1 and never matches a
+                    ' field index.
+                    Case "t"
+                        sample = j
+                    Case "pos"
+                        position = j
+                    Case "force"
+                        force = j
+                    Case "multi"
+                        multi = j
+                    Case "offset_force"
+                        offset_force = j
                 End Select
                 line = stramp
                 j = j + 1
             Loop
-            i = i + 1
-        Loop
-
-        'import multiplexed data
-        row.Cells("length").Value = i
-        test_length = i
-        row.Cells("Ften").Value = 200
-        str_Multi = CStr(row.Cells("multi").Value)
-        With CType(row.Cells("view_speed"), DataGridViewComboBoxCell)
-            'el text y despues el value
-            Do While str_Multi <> ""
-                view_speed = view_speed + 1
-                .Items.Add(CStr(view_speed) & ": " & parse(str_Multi, ";"))
+            i = 0
+            Do While reader.Peek >= 0
+                mylines = reader.ReadLine()
+                line = mylines
+                line = line.Replace(" ", "")
+                j = 0
+                Do While j < 15 And InStr(line, ";") > 0
+                    parse(line, stramp, ";")
+                    Select Case j
+                        Case sample
+                            canal(i, 2) = CSng(Val(line))
+                        Case position
+                            canal(i, 0) = CSng(Val(line))
+                        Case force
+                            ' An offset column before this one has given this row's offset; one after
+                            ' it takes its offset off itself.
+                            canal(i, 1) = CSng(Val(line) - IIf(offset_force < force, offset, 0))
+                        Case multi
+                            ' Commas become semicolons so the list can be split per entry below. The
+                            ' value from the last row wins.
+                            line = line.Replace(",", ";")
+                            row.Cells("multi").Value = line
+                        Case offset_force
+                            offset = CInt(Val(line))
+                            canal(i, 1) = canal(i, 1) - offset
+                    End Select
+                    line = stramp
+                    j = j + 1
+                Loop
+                i = i + 1
             Loop
-            If .Items.Count > 0 Then
-                'iniciar secuencia
-                .Value = "All"
-                test_view_speed = 0
-            End If
-        End With
 
-        ReDim averages(average_interp, 2)
-        reader.Close()
+            'import multiplexed data
+            row.Cells("length").Value = i
+            test_length = i
+            row.Cells("Ften").Value = 200
+            str_Multi = CStr(row.Cells("multi").Value)
+            With CType(row.Cells("view_speed"), DataGridViewComboBoxCell)
+                'el text y despues el value
+                Do While str_Multi <> ""
+                    view_speed = view_speed + 1
+                    .Items.Add(CStr(view_speed) & ": " & parse(str_Multi, ";"))
+                Loop
+                If .Items.Count > 0 Then
+                    'iniciar secuencia
+                    .Value = "All"
+                    test_view_speed = 0
+                End If
+            End With
+
+            ReDim averages(average_interp, 2)
+            reader.Close()
+        Catch
+            ' A file that can't be read is not left open, nor loading set.
+            reader.Close() : cargando = False : Throw
+        End Try
         cargando = False
 
         Update_Test_at_Collection()

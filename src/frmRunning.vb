@@ -166,7 +166,6 @@ Public Class frmRunning
 
         actualiza_barra_estado()
 
-        pos = 0
         pos += 1
 
         pos_ant = position

@@ -83,11 +83,13 @@ Public Class frmSpringTest
 
         If im.Width = 0 Or im.Height = 0 Then Exit Sub
 
+        If gr IsNot Nothing Then gr.Dispose()
         gr = Graphics.FromImage(im)
 
         gr.Clear(Color.Black)
 
-        Dim meh As Integer = (maxPosForce - offsetY) * scaleY + im.Height / 2
+        ' Flipped as the plotted points are.
+        Dim meh As Integer = im.Height - ((maxPosForce - offsetY) * scaleY + im.Height / 2)
         gr.DrawLine(Pens.Yellow, 0, meh, im.Width, meh)
         gr.DrawString("0 N", Font, Brushes.Yellow, 0, meh)
 
@@ -221,8 +223,8 @@ Public Class frmSpringTest
                     If loop_spring_test = 2 Then
 
                         ' Samples from the maximum onward are moved to row 0. With cont 500 and a
-                        ' maximum at 420, rows 0 to 80 are filled. Resetting cont affects only
-                        ' this call.
+                        ' maximum at 420, rows 0 to 80 are filled, which the length counts (with
+                        ' this sample, added below). Resetting cont affects only this call.
                         counter = cont - maxPosition
 
                         For i = 0 To cont - maxPosition
@@ -234,7 +236,7 @@ Public Class frmSpringTest
 
                         cont = 0
 
-                        spring_test_length = 0
+                        spring_test_length = counter
 
                     ElseIf loop_spring_test = 3 Then
 

@@ -385,8 +385,9 @@ Module modulo
         dec_spring = 5
         str_spring = "Kg/mm"
       Case 2  '2:Lb
-        coef_force = 2.2272756
+        coef_force = 2.2046226
         str_force = "Lbs"
+        dec_force = 1
         dec_spring = 4
         str_spring = "Lb/in"
     End Select
@@ -418,7 +419,6 @@ Module modulo
         str_temp = "ºF"
         coef_temp = 1.8
         offset_temp = 32
-        dec_force = 1
     End Select
   End Sub
 
@@ -793,6 +793,29 @@ salir:
   End Sub
 
   ''' <summary>
+  ''' A password is saved as "salt$hash": a random salt and the PBKDF2 hash of the password with
+  ''' it, both in Base64. The salt of a saved one gives the hash to compare a typed password with.
+  ''' </summary>
+  Public Function HashPassword(ByVal clave As String, Optional ByVal salt() As Byte = Nothing) As String
+    If salt Is Nothing Then
+      ReDim salt(15)
+      Security.Cryptography.RandomNumberGenerator.Create().GetBytes(salt)
+    End If
+    Using kdf As New Security.Cryptography.Rfc2898DeriveBytes(clave, salt, 10000)
+      HashPassword = Convert.ToBase64String(salt) & "$" & Convert.ToBase64String(kdf.GetBytes(32))
+    End Using
+  End Function
+
+  ''' <summary>
+  ''' A setting with no "$" is compared as it is: the empty password that no change has replaced
+  ''' yet, or one saved before passwords were hashed.
+  ''' </summary>
+  Public Function CheckPassword(ByVal clave As String, ByVal guardada As String) As Boolean
+    If InStr(guardada, "$") = 0 Then Return clave = guardada
+    Return HashPassword(clave, Convert.FromBase64String(Split(guardada, "$")(0))) = guardada
+  End Function
+
+  ''' <summary>
   ''' SetUnitConstants must run first: the coefficients start at 0, and ToSystemUnits would divide
   ''' by them. For example, 100 Kg becomes 980 N and 25 ºC becomes 77 ºF.
   ''' </summary>
@@ -804,9 +827,9 @@ salir:
         ToUserUnits = value * coef_speed
       Case UT.TEMP
         ToUserUnits = value * coef_temp + offset_temp
-      ' Spring slope converts both force and length.
+      ' Spring slope is force per length: both are converted.
       Case UT.SLOPE
-        ToUserUnits = value * coef_force * coef_speed
+        ToUserUnits = value * coef_force / coef_speed
     End Select
   End Function
 
@@ -819,7 +842,7 @@ salir:
       Case UT.TEMP
         ToSystemUnits = (value - offset_temp) / coef_temp
       Case UT.SLOPE
-        ToSystemUnits = value / coef_force / coef_speed
+        ToSystemUnits = value / coef_force * coef_speed
     End Select
   End Function
 
@@ -834,7 +857,7 @@ salir:
     temp = ch_value(2)
     If ExtComms.IR_com(0) > 0 Then temp = ExtComms.COMM_Get_CH_Value(ExtComms.COMMS_ENUM.COMM_IR0, 0)
     If temp < 1000 Then
-      s = Int(ToUserUnits(temp + 0.5, UT.TEMP))
+      s = Int(ToUserUnits(temp, UT.TEMP) + 0.5)
     Else
       s = "---"
     End If

@@ -159,8 +159,8 @@ Public Class UsersTests
 
     ''' <summary>
     ''' The administrator changes his password from the login dialog: a wrong old password and
-    ''' unequal new ones are refused; afterwards the old password no longer logs in and the new one
-    ''' does. The engineer changes his own password the same way.
+    ''' unequal new ones are refused; afterwards the old password no longer logs in and the new one,
+    ''' kept hashed, does. The engineer changes his own password the same way.
     ''' </summary>
     <Fact>
     Public Sub ChangedPasswordIsTheOneThatWorks()
@@ -187,7 +187,8 @@ Public Class UsersTests
                        Assert.Equal("Error:|Error:|Change password:|Error:", String.Join("|", Ui.Messages).Replace(": ", ":"))
                        Assert.Equal("", kept)
                        Assert.Equal(P_USER.ADM, CType(user, P_USER))
-                       Assert.Equal("n1", GetSetting(Sec, "admin", "administrator"))
+                       Dim saved = GetSetting(Sec, "admin", "administrator")
+                       Assert.True(saved <> "n1" And CheckPassword("n1", saved))
 
                        OnManage(Sub(m) ChangePass(m, "", "e1", "e1"))
                        Login(f, Sub(l)
@@ -197,8 +198,8 @@ Public Class UsersTests
                                     l.cmdManage.PerformClick()
                                     Enter(l, l.optUser1, "e1")
                                 End Sub)
-                       Assert.Equal("e1", GetSetting(Sec, "admin", "engineer"))
-                       Assert.Equal("n1", GetSetting(Sec, "admin", "administrator"))
+                       Assert.True(GetSetting(Sec, "admin", "engineer") <> "e1" And CheckPassword("e1", GetSetting(Sec, "admin", "engineer")))
+                       Assert.Equal(saved, GetSetting(Sec, "admin", "administrator"))
                        Assert.Equal("Engineer", f.estado.Panels(1).Text)
                    Finally
                        Reset(f)

@@ -33,12 +33,13 @@ Public Class OptionsTests
 
     ''' <summary>
     ''' Cancel leaves the settings; N and m/s with OK relabel the grid and convert the recorded
-    ''' test's values, max speed included.
+    ''' test's values, max speed and spring constant included.
     ''' </summary>
     <Fact>
     Public Sub UnitsChangeRelabelsGridAndConvertsValues()
         Ui.Run(Sub()
                    Dim m = Ui.MainWindow()
+                   latest_spring_slope = 0.5
                    Record(m)
                    Dim kg = Val(Cell(m, "Ften")), mm = Val(Cell(m, "Vmax"))
                    Assert.True(kg > 10 And mm > 100, kg & " " & mm)
@@ -61,7 +62,9 @@ Public Class OptionsTests
                        Assert.Equal("Max speed (m/s)", m.grd.Columns("Vmax").HeaderText)
                        Assert.InRange(Val(Cell(m, "Ften")), kg * 9.8 - 1, kg * 9.8 + 1)
                        Assert.InRange(Val(Cell(m, "Vmax")), mm / 1000 - 0.001, mm / 1000 + 0.001)
+                       Assert.Equal(4900, CInt(Val(Cell(m, "spring_slope"))))
                    Finally
+                       latest_spring_slope = 0
                        Configure(m, Sub(c)
                                         c.cmbUnitsForce.SelectedIndex = 1
                                         c.cmbUnitsVel.SelectedIndex = 1

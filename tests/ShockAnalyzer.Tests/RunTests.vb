@@ -181,7 +181,8 @@ Public Class RunTests
     ''' <summary>
     ''' Profiles: a new one starts empty (also at a later opening), typed steps and a rename in the
     ''' combo are kept in the settings and come back at the next opening, and Remove (confirmed)
-    ''' drops one. A feature value typed for the file name builds the test name at once.
+    ''' drops one. A feature value typed for the file name builds the test name at once; a feature
+    ''' whose name is cleared leaves the later ones kept.
     ''' </summary>
     <Fact>
     Public Sub ProfilesAndFeaturesAreKept()
@@ -207,12 +208,14 @@ Public Class RunTests
                                     g.CurrentCell = g(1, 0)
                                     g.BeginEdit(True)
                                     g.EditingControl.Text = "acme"
+                                    g(0, 1).Value = ""
                                     g.CurrentCell = g(1, 1)
                                     Assert.StartsWith("ACME_", f.txtTestName.Text)
                                     Assert.EndsWith("_" & name.Substring(name.Length - 3), f.txtTestName.Text)
                                     Press(f, Keys.Escape)
                                 End Sub)
                        Assert.StartsWith("ACME_", test_Name)
+                       Assert.StartsWith("Type|", GetSetting("ShockAnalyzer20", "features", "feature2"))
                        Ui.Pump(500)
                        Ui.Answer = "Yes"
                        Setup(m, Sub(f)

@@ -246,7 +246,7 @@ Public Class SavedTestsTests
     ''' Grid edits: a comment typed in frmComments and a spring offset typed in its cell are kept, the
     ''' graph redrawn, and with autosave the edited test (not another) is saved again, deleting no other
     ''' test's file; a comment given on a second click of its cell stays; a name typed in its cell renames
-    ''' the file; a comment keeps its lines through the dialog; with autosave off, File > New saves a
+    ''' the file; a comment keeps its lines and commas through the dialog; with autosave off, File > New saves a
     ''' renamed test in place of its old file and another changed one under its own name.
     ''' </summary>
     <Fact>
@@ -257,12 +257,12 @@ Public Class SavedTestsTests
                Open(m, "EDA", "EDB")
                Dim b = File.ReadAllBytes("EDB.shkx"), img = m.curva.Image
                Ui.OnForm(Of frmComments)(Sub(f)
-                                             f.txtComments.Text = "first" & vbLf & "second"
+                                             f.txtComments.Text = "first" & vbLf & "1,5 mm"
                                              f.cmdOK.PerformClick()
                                          End Sub)
                Click(g, "coment", 0)
-               Assert.Equal("first" & vbCrLf & "second", g("coment", 0).Value)
-               Assert.Contains(vbCrLf & "comments=first|second" & vbCrLf, Header("EDA"))
+               Assert.Equal("first" & vbCrLf & "1,5 mm", g("coment", 0).Value)
+               Assert.Contains(vbCrLf & "comments=first|1,5 mm" & vbCrLf, Header("EDA"))
                g.Columns("spring_offset").Visible = True
                Click(g, "spring_offset", 0)
                g.BeginEdit(True)
@@ -292,11 +292,11 @@ Public Class SavedTestsTests
                Assert.Equal({True, False}, {File.Exists("EDR.shkx"), File.Exists("EDB.shkx")})
                Ui.ClearTests(m)
                Open(m, "EDA", "EDR")
-               Assert.Equal("first" & vbCrLf & "second", g("coment", 0).Value)
+               Assert.Equal("first" & vbCrLf & "1,5 mm", g("coment", 0).Value)
                Assert.Equal(" 7", g("spring_offset", 0).Value)
                Ui.OnForm(Of frmComments)(Sub(f) f.cmdOK.PerformClick())
                Click(g, "coment", 0)
-               Assert.Contains(vbCrLf & "comments=first|second" & vbCrLf, Header("EDA"))
+               Assert.Contains(vbCrLf & "comments=first|1,5 mm" & vbCrLf, Header("EDA"))
                autosave = 0
                Click(g, "name", 0)
                g.BeginEdit(True)

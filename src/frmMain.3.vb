@@ -432,8 +432,9 @@ Partial Friend Class frmMain
                     nombre = ""
                 End If
             Loop
-            ' Room for maxLengthTime × 1000 samples in each of three channels.
-            ReDim canal(maxLengthTime * 1000, 3)
+            ' Room for maxLengthTime × 1000 samples in each of three channels, or for all of a
+            ' test recorded with a longer maximum.
+            ReDim canal(Math.Max(maxLengthTime * 1000, test_length), 3)
             ReDim averages(average_interp, 2)
             Dim row_ As Short = 0
             Do

@@ -211,7 +211,7 @@ Public Class SavedTestsTests
 
     ''' <summary>
     ''' File > Save as (its toolbar button): header lines (max_time the test's time), '#', the three channel blocks; opened again,
-    ''' the same samples and values. A sample cut short at a file's end is left out.
+    ''' also under a maximum length shorter than the test, the same samples and values. A sample cut short at a file's end is left out.
     ''' </summary>
     <Fact>
     Public Sub SaveAsThenOpenGivesTheSameTest()
@@ -230,7 +230,9 @@ Public Class SavedTestsTests
                Assert.Equal(h.Length + 1 + 3 * n * 4, size)
                Ui.ClearTests(m)
                File.WriteAllBytes("SVC.shkx", File.ReadAllBytes("SVB.shkx").Take(CInt(size) - 2).ToArray())
+               Dim max = maxLengthTime : maxLengthTime = 1
                Open(m, "SVB", "SVC")
+               maxLengthTime = max
                Assert.Equal(recorded("RECA"), cols.Select(Function(c) CStr(m.grd(c, 0).Value)))
                Dim again = CType(ensayos(1), Single(,)), cut = CType(ensayos(2), Single(,))
                For c = 0 To 2

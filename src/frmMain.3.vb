@@ -224,8 +224,9 @@ Partial Friend Class frmMain
                             cadena_minforce += myFormat(Fcom, dec_force)
                             If cadena_temp <> "" Then cadena_temp += "; "
                             ' A maximum temperature above 1000 is written as "-" instead of a
-                            ' value.
-                            If maxtemp > 1000 Then cadena_temp += "-" Else cadena_temp += myFormat(ToUserUnits(maxtemp, UT.TEMP), 1)
+                            ' value. maxtemp is in the user's units already, less the 30 degrees
+                            ' that the Fahrenheit plot starts at.
+                            If maxtemp > 1000 Then cadena_temp += "-" Else cadena_temp += myFormat(maxtemp + IIf(offset_temp > 0, 30, 0), 1)
                             ' The scales cover every step (EndTestProcess sees only the last).
                             MAX_FORCE = Math.Max(MAX_FORCE, Math.Max(Ften, Fcom)) : MAX_TEMP = Math.Max(MAX_TEMP, maxtemp)
                         End If

@@ -33,7 +33,8 @@ Public Class OptionsTests
 
     ''' <summary>
     ''' Cancel leaves the settings; N and m/s with OK relabel the grid and convert the recorded
-    ''' test's values, max speed and spring constant included.
+    ''' test's values, max speed and spring constant included; in ºF the maximum temperature too, the
+    ''' forces keeping no decimals.
     ''' </summary>
     <Fact>
     Public Sub UnitsChangeRelabelsGridAndConvertsValues()
@@ -56,6 +57,7 @@ Public Class OptionsTests
                    Configure(m, Sub(c)
                                     c.cmbUnitsForce.SelectedIndex = 0
                                     c.cmbUnitsVel.SelectedIndex = 0
+                                    c.cmbUnitsTemp.SelectedIndex = 1
                                 End Sub)
                    Try
                        Assert.Equal("Rebound (N)", m.grd.Columns("Ften").HeaderText)
@@ -63,11 +65,14 @@ Public Class OptionsTests
                        Assert.InRange(Val(Cell(m, "Ften")), kg * 9.8 - 1, kg * 9.8 + 1)
                        Assert.InRange(Val(Cell(m, "Vmax")), mm / 1000 - 0.001, mm / 1000 + 0.001)
                        Assert.Equal(4900, CInt(Val(Cell(m, "spring_slope"))))
+                       Assert.DoesNotContain(".", Cell(m, "Ften"))
+                       Assert.Equal(77, CInt(Val(Cell(m, "Tmax"))))
                    Finally
                        latest_spring_slope = 0
                        Configure(m, Sub(c)
                                         c.cmbUnitsForce.SelectedIndex = 1
                                         c.cmbUnitsVel.SelectedIndex = 1
+                                        c.cmbUnitsTemp.SelectedIndex = 0
                                     End Sub)
                        Ui.ClearTests(m)
                    End Try

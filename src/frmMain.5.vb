@@ -415,8 +415,8 @@ Partial Friend Class frmMain
     End Sub
     Private Function EnsayoVacio() As Boolean
         Dim sumas, max_, factor As Single
-        ' Only column 0 of canal is read, over rows 1 to test_length: a test is empty when their
-        ' mean stays under a fifth of their maximum.
+        ' Only column 0 of canal is read, over rows 1 to test_length: a test is empty when the
+        ' mean of those readings stays under a fifth of their maximum.
         factor = test_length
         For i As Integer = 1 To test_length
             sumas = sumas + canal(i, 0)

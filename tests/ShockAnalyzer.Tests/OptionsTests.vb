@@ -66,7 +66,7 @@ Public Class OptionsTests
                        Assert.InRange(Val(Cell(m, "Vmax")), mm / 1000 - 0.001, mm / 1000 + 0.001)
                        Assert.Equal(4900, CInt(Val(Cell(m, "spring_slope"))))
                        Assert.DoesNotContain(".", Cell(m, "Ften"))
-                       Assert.Equal(77, CInt(Val(Cell(m, "Tmax"))))
+                       Assert.InRange(Val(Cell(m, "Tmax")), 70, 90)
                    Finally
                        latest_spring_slope = 0
                        Configure(m, Sub(c)

@@ -47,18 +47,18 @@ Module ExtComms
     ''' ECOMM_Save_Config writes them back.
     ''' </summary>
     Private Function EXT_Init_(ByVal ECOMM_type As COMMS_ENUM, ByVal MOD_NAME As String) As Integer
-        Dim opened As Boolean, port As Integer
+        Dim port As Integer
 
         ' A missing setting yields -1, and text that does not start with a number yields 0 through
         ' Val.
-        port = CInt(Val(GetSetting("ShockAnalyzer20", "COMMS", MOD_NAME, CStr(-1))))
+        port = CInt(Val(GetSetting(app_name, "COMMS", MOD_NAME, CStr(-1))))
         ' A first run stores 0, so the key exists and no connection is tried.
         If port < 0 Then
             port = 0
-            SaveSetting("ShockAnalyzer20", "COMMS", MOD_NAME, CStr(port))
+            SaveSetting(app_name, "COMMS", MOD_NAME, CStr(port))
         End If
         ' Only positive ports are opened; 0 leaves the module unconnected.
-        If port > 0 Then opened = COMM_Open_Connection(ECOMM_type, port) <> 0
+        If port > 0 Then COMM_Open_Connection(ECOMM_type, port)
 
         Return port
     End Function
@@ -71,7 +71,7 @@ Module ExtComms
 
     Public Sub ECOMM_Save_Config()
         For a As Integer = 0 To IR_MODULES - 1
-            SaveSetting("ShockAnalyzer20", "COMMS", "COMM_IR" & CStr(a), CStr(IR_com(a)))
+            SaveSetting(app_name, "COMMS", "COMM_IR" & CStr(a), CStr(IR_com(a)))
         Next
     End Sub
 

@@ -118,7 +118,7 @@ Partial Friend Class frmMain
 					.CellTemplate.Style.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleRight
 				End If
 				
-				Dim tamaño As Integer = GetSetting("ShockAnalyzer20", "columns", .Name, ancho)
+				Dim tamaño As Integer = GetSetting(app_name, "columns", .Name, ancho)
 				If tamaño > 10 Then
 					.Width = tamaño
 				Else
@@ -422,7 +422,7 @@ Partial Friend Class frmMain
 					Call FinalEnsayo()
 					
 				Else
-					If MsgBox(msg(50), MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, "ShockAnalyzer20") = MsgBoxResult.Yes Then Close()
+					If MsgBox(msg(50), MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, app_name) = MsgBoxResult.Yes Then Close()
 				End If
 				
 				

@@ -265,66 +265,66 @@ ErrorEscritura:
 
 		' GetSetting reads the current user's VB program settings and returns the default when a
 		' key is missing.
-		ruta = GetSetting("ShockAnalyzer20", "main", "path", "")
+		ruta = GetSetting(app_name, "main", "path", "")
 
-		test_Name = GetSetting("ShockAnalyzer20", "main", "test_name", "TEST_001")
+		test_Name = GetSetting(app_name, "main", "test_name", "TEST_001")
 
 		' A stored but empty name would otherwise replace the default.
 		If test_Name = "" Then test_Name = "TEST_001"
 
 		' Val reads only the leading number with "." as the decimal mark and gives 0 for text that
 		' is not a number.
-		vfd_maxspeed_ms = Val(GetSetting("ShockAnalyzer20", "main", "vfd_maxspeed_ms", "400"))
-		min_PWM = Val(GetSetting("ShockAnalyzer20", "main", "min_pwm", "20"))
-		thermocouple_offset = Val(GetSetting("ShockAnalyzer20", "main", "thermocouple_offset", CStr(0)))
+		vfd_maxspeed_ms = Val(GetSetting(app_name, "main", "vfd_maxspeed_ms", "400"))
+		min_PWM = Val(GetSetting(app_name, "main", "min_pwm", "20"))
+		thermocouple_offset = Val(GetSetting(app_name, "main", "thermocouple_offset", CStr(0)))
 
-		closed_loop = Val(GetSetting("ShockAnalyzer20", "main", "closed_loop", "0"))
-		Kp = Val(GetSetting("ShockAnalyzer20", "main", "kp", CStr(1)))
-		Ki = Val(GetSetting("ShockAnalyzer20", "main", "ki", CStr(1)))
+		closed_loop = Val(GetSetting(app_name, "main", "closed_loop", "0"))
+		Kp = Val(GetSetting(app_name, "main", "kp", CStr(1)))
+		Ki = Val(GetSetting(app_name, "main", "ki", CStr(1)))
 
-		tc_filter = Val(GetSetting("ShockAnalyzer20", "main", "tc_filter", CStr(500)))
+		tc_filter = Val(GetSetting(app_name, "main", "tc_filter", CStr(500)))
 
-		peak_max = Val(GetSetting("ShockAnalyzer20", "main", "peak_max", CStr(PEAK_MAX_TYPE.PK_OFF)))
+		peak_max = Val(GetSetting(app_name, "main", "peak_max", CStr(PEAK_MAX_TYPE.PK_OFF)))
 
-		show_zero_point_PFV = Val(GetSetting("ShockAnalyzer20", "main", "show_zero_point_PFV", CStr(0)))
-		show_circles_PFV = Val(GetSetting("ShockAnalyzer20", "main", "show_circles_PFV", CStr(1)))
+		show_zero_point_PFV = Val(GetSetting(app_name, "main", "show_zero_point_PFV", CStr(0)))
+		show_circles_PFV = Val(GetSetting(app_name, "main", "show_circles_PFV", CStr(1)))
 
-		enable_change_dir = Val(GetSetting("ShockAnalyzer20", "main", "enable_change_dir", CStr(1)))
+		enable_change_dir = Val(GetSetting(app_name, "main", "enable_change_dir", CStr(1)))
 
-		test_comment = GetSetting("ShockAnalyzer20", "main", "comment", "")
+		test_comment = GetSetting(app_name, "main", "comment", "")
 
-		puerto = Val(GetSetting("ShockAnalyzer20", "COMMS", "main_com", "2"))
+		puerto = Val(GetSetting(app_name, "COMMS", "main_com", "2"))
 
-		idioma = GetSetting("ShockAnalyzer20", "main", "language", "english")
+		idioma = GetSetting(app_name, "main", "language", "english")
 
-		unitsForce = Val(GetSetting("ShockAnalyzer20", "main", "units_force", "1"))
-		unitsVel = Val(GetSetting("ShockAnalyzer20", "main", "units_vel", "1"))
-		unitsTemp = Val(GetSetting("ShockAnalyzer20", "main", "units_temp", "0"))
+		unitsForce = Val(GetSetting(app_name, "main", "units_force", "1"))
+		unitsVel = Val(GetSetting(app_name, "main", "units_vel", "1"))
+		unitsTemp = Val(GetSetting(app_name, "main", "units_temp", "0"))
 
-		single_test = Val(GetSetting("ShockAnalyzer20", "main", "single_test", Str(1)))
+		single_test = Val(GetSetting(app_name, "main", "single_test", Str(1)))
 
-		autosave = Val(GetSetting("ShockAnalyzer20", "main", "autosave", "1"))
+		autosave = Val(GetSetting(app_name, "main", "autosave", "1"))
 
-		maxLengthTime = Val(GetSetting("ShockAnalyzer20", "main", "maxlength", "50"))
+		maxLengthTime = Val(GetSetting(app_name, "main", "maxlength", "50"))
 
-		thickness = Val(GetSetting("ShockAnalyzer20", "color", "thickness", "2"))
-		MultiSpeedColour = Val(GetSetting("ShockAnalyzer20", "color", "multispeed_color", "2"))
+		thickness = Val(GetSetting(app_name, "color", "thickness", "2"))
+		MultiSpeedColour = Val(GetSetting(app_name, "color", "multispeed_color", "2"))
 		mnMultiColor.Checked = (MultiSpeedColour <> 0)
 
-		logo = Val(GetSetting("ShockAnalyzer20", "main", "logo", "1"))
-		apaisado = Val(GetSetting("ShockAnalyzer20", "main", "landscape", "1"))
-		print_temperature = Val(GetSetting("ShockAnalyzer20", "main", "print_temperature", "1"))
+		logo = Val(GetSetting(app_name, "main", "logo", "1"))
+		apaisado = Val(GetSetting(app_name, "main", "landscape", "1"))
+		print_temperature = Val(GetSetting(app_name, "main", "print_temperature", "1"))
 
 
-		tabla = Val(GetSetting("ShockAnalyzer20", "main", "table", "0"))
-		color_print = Val(GetSetting("ShockAnalyzer20", "main", "color_print", "1"))
+		tabla = Val(GetSetting(app_name, "main", "table", "0"))
+		color_print = Val(GetSetting(app_name, "main", "color_print", "1"))
 
-		report_type = Val(GetSetting("ShockAnalyzer20", "main", "report_type", "1"))
+		report_type = Val(GetSetting(app_name, "main", "report_type", "1"))
 
 
 		' A stored value that matches none of these leaves modo and the option buttons as they
 		' were.
-		valor = GetSetting("ShockAnalyzer20", "main", "optionx", "FP")
+		valor = GetSetting(app_name, "main", "optionx", "FP")
 
 		If valor = "FP" Then
 			optX_FP.Checked = True
@@ -347,52 +347,52 @@ ErrorEscritura:
 			modo = mode.FVT
 		End If
 
-		chkAverage.Checked = (Val(GetSetting("ShockAnalyzer20", "main", "average", CStr(0))) <> 0)
-		chkWidth.Checked = (Val(GetSetting("ShockAnalyzer20", "main", "adjust", CStr(0))) <> 0)
-		chkThermocouple.Checked = (Val(GetSetting("ShockAnalyzer20", "main", "show_temp", CStr(0))) <> 0)
-		chkSpring.Checked = (Val(GetSetting("ShockAnalyzer20", "main", "spring", CStr(0))) <> 0)
-		chkCompensate.Checked = (Val(GetSetting("ShockAnalyzer20", "main", "compensate", CStr(0))) <> 0)
+		chkAverage.Checked = (Val(GetSetting(app_name, "main", "average", CStr(0))) <> 0)
+		chkWidth.Checked = (Val(GetSetting(app_name, "main", "adjust", CStr(0))) <> 0)
+		chkThermocouple.Checked = (Val(GetSetting(app_name, "main", "show_temp", CStr(0))) <> 0)
+		chkSpring.Checked = (Val(GetSetting(app_name, "main", "spring", CStr(0))) <> 0)
+		chkCompensate.Checked = (Val(GetSetting(app_name, "main", "compensate", CStr(0))) <> 0)
 
-		invert_cell = Val(GetSetting("ShockAnalyzer20", "main", "invert_cell", "0"))
+		invert_cell = Val(GetSetting(app_name, "main", "invert_cell", "0"))
 		chkInvert.Checked = invert_cell
 
 		chkMulticolor.Checked = (MultiSpeedColour <> 0)
 
-		dyno_name = GetSetting("ShockAnalyzer20", "dyno", "dyno_name", "ShockAnalyzer-1")
-		sensor_length = Val(GetSetting("ShockAnalyzer20", "dyno", "sensor_length", "100"))
+		dyno_name = GetSetting(app_name, "dyno", "dyno_name", "ShockAnalyzer-1")
+		sensor_length = Val(GetSetting(app_name, "dyno", "sensor_length", "100"))
 
 		Dim tmp_date_spring_test As String
 		Dim frmDatos As frmData = frmData.DefInstance
 		frmDatos = Nothing
 
-		MAX_SEC = Val(GetSetting("ShockAnalyzer20", "scale", "max_time", "10"))
-		MAX_SPEED = Val(GetSetting("ShockAnalyzer20", "scale", "max_speed", "10"))
-		MAX_FORCE = Val(GetSetting("ShockAnalyzer20", "scale", "max_force", "10"))
+		MAX_SEC = Val(GetSetting(app_name, "scale", "max_time", "10"))
+		MAX_SPEED = Val(GetSetting(app_name, "scale", "max_speed", "10"))
+		MAX_FORCE = Val(GetSetting(app_name, "scale", "max_force", "10"))
 
-		ch_max(0) = Val(GetSetting("ShockAnalyzer20", "channels", "ch00_max", "500"))
-		ch_scale(0) = Val(GetSetting("ShockAnalyzer20", "channels", "ch00_scale", "1"))
-		ch_decs(0) = Val(GetSetting("ShockAnalyzer20", "channels", "ch00_decs", "1"))
+		ch_max(0) = Val(GetSetting(app_name, "channels", "ch00_max", "500"))
+		ch_scale(0) = Val(GetSetting(app_name, "channels", "ch00_scale", "1"))
+		ch_decs(0) = Val(GetSetting(app_name, "channels", "ch00_decs", "1"))
 
-		ch_max(1) = Val(GetSetting("ShockAnalyzer20", "channels", "ch01_max", "500"))
-		ch_scale(1) = Val(GetSetting("ShockAnalyzer20", "channels", "ch01_scale", "0.01"))
-		ch_decs(1) = Val(GetSetting("ShockAnalyzer20", "channels", "ch01_decs", "1"))
-		loadcell_zero = Val(GetSetting("ShockAnalyzer20", "channels", "ch01_zero", "1"))
+		ch_max(1) = Val(GetSetting(app_name, "channels", "ch01_max", "500"))
+		ch_scale(1) = Val(GetSetting(app_name, "channels", "ch01_scale", "0.01"))
+		ch_decs(1) = Val(GetSetting(app_name, "channels", "ch01_decs", "1"))
+		loadcell_zero = Val(GetSetting(app_name, "channels", "ch01_zero", "1"))
 
-		ch_max(2) = Val(GetSetting("ShockAnalyzer20", "channels", "ch02_max", "300"))
-		ch_decs(2) = Val(GetSetting("ShockAnalyzer20", "channels", "ch02_decs", "0"))
+		ch_max(2) = Val(GetSetting(app_name, "channels", "ch02_max", "300"))
+		ch_decs(2) = Val(GetSetting(app_name, "channels", "ch02_decs", "0"))
 
-		thr_filter = Val(GetSetting("ShockAnalyzer20", "main", "thr_filter", "7"))
+		thr_filter = Val(GetSetting(app_name, "main", "thr_filter", "7"))
 		' Only an upper limit is enforced, so values of 15 or less pass through unchanged.
 		If (thr_filter > 15) Then thr_filter = 15
-		filter_size = Val(GetSetting("ShockAnalyzer20", "main", "filter", "15"))
-		load_cell_delay = Val(GetSetting("ShockAnalyzer20", "main", "load_cell_delay", "7"))
-		average_interp = Val(GetSetting("ShockAnalyzer20", "main", "average_interp", "120"))
-		loop_peak_threshold = Val(GetSetting("ShockAnalyzer20", "main", "loop_peak_threshold", "1"))
+		filter_size = Val(GetSetting(app_name, "main", "filter", "15"))
+		load_cell_delay = Val(GetSetting(app_name, "main", "load_cell_delay", "7"))
+		average_interp = Val(GetSetting(app_name, "main", "average_interp", "120"))
+		loop_peak_threshold = Val(GetSetting(app_name, "main", "loop_peak_threshold", "1"))
 
-		latest_spring_offset = Val(GetSetting("ShockAnalyzer20", "main", "spring_offset", "0"))
-		latest_spring_slope = Val(GetSetting("ShockAnalyzer20", "main", "spring_slope", "0"))
+		latest_spring_offset = Val(GetSetting(app_name, "main", "spring_offset", "0"))
+		latest_spring_slope = Val(GetSetting(app_name, "main", "spring_slope", "0"))
 
-		tmp_date_spring_test = GetSetting("ShockAnalyzer20", "main", "spring_test_date", "")
+		tmp_date_spring_test = GetSetting(app_name, "main", "spring_test_date", "")
 		' A missing or unreadable stored date falls back to the current time.
 		If IsDate(tmp_date_spring_test) Then
 			spring_test_date = tmp_date_spring_test
@@ -402,7 +402,7 @@ ErrorEscritura:
 
 		' When the key is missing, Val("") gives 0, so the users button stays hidden. Any nonzero
 		' value shows it.
-		passEnabled = Val(GetSetting("ShockAnalyzer20", "admin", "password_enabled", ""))
+		passEnabled = Val(GetSetting(app_name, "admin", "password_enabled", ""))
 		cmdUsers.Visible = passEnabled
 
 		CargarColor()

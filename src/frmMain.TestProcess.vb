@@ -20,35 +20,35 @@ Partial Friend Class frmMain
         ' are not written back until that finishes.
         If cargando Then Exit Sub
         'Fichero de configuracion
-        SaveSetting("ShockAnalyzer20", "main", "path", ruta)
-        SaveSetting("ShockAnalyzer20", "main", "test_name", test_Name)
-        SaveSetting("ShockAnalyzer20", "main", "min_pwm", Str(min_PWM))
-        SaveSetting("ShockAnalyzer20", "main", "vfd_maxspeed_ms", Str(vfd_maxspeed_ms))
-        SaveSetting("ShockAnalyzer20", "main", "closed_loop", CStr(IIf(closed_loop, "1", "0")))
-        SaveSetting("ShockAnalyzer20", "main", "kp", Str(Kp))
-        SaveSetting("ShockAnalyzer20", "main", "ki", Str(Ki))
-        SaveSetting("ShockAnalyzer20", "main", "thermocouple_offset", Str(thermocouple_offset))
-        SaveSetting("ShockAnalyzer20", "main", "tc_filter", Str(tc_filter))
-        SaveSetting("ShockAnalyzer20", "main", "show_zero_point_PFV", Str(show_zero_point_PFV))
-        SaveSetting("ShockAnalyzer20", "main", "show_circles_PFV", Str(show_circles_PFV))
-        SaveSetting("ShockAnalyzer20", "main", "enable_change_dir", Str(enable_change_dir))
-        SaveSetting("ShockAnalyzer20", "main", "peak_max", Str(peak_max))
-        SaveSetting("ShockAnalyzer20", "main", "comment", test_comment)
-        SaveSetting("ShockAnalyzer20", "COMMS", "main_com", Str(puerto))
-        SaveSetting("ShockAnalyzer20", "main", "language", idioma)
-        SaveSetting("ShockAnalyzer20", "main", "units_force", Str(unitsForce))
-        SaveSetting("ShockAnalyzer20", "main", "units_vel", Str(unitsVel))
-        SaveSetting("ShockAnalyzer20", "main", "units_temp", Str(unitsTemp))
-        SaveSetting("ShockAnalyzer20", "main", "single_test", Str(single_test))
-        SaveSetting("ShockAnalyzer20", "main", "autosave", Str(autosave))
-        SaveSetting("ShockAnalyzer20", "main", "maxlength", Str(maxLengthTime))
-        SaveSetting("ShockAnalyzer20", "color", "thickness", Str(thickness))
-        SaveSetting("ShockAnalyzer20", "color", "multispeed_color", Str(MultiSpeedColour))
-        SaveSetting("ShockAnalyzer20", "main", "landscape", Str(apaisado))
-        SaveSetting("ShockAnalyzer20", "main", "print_temperature", Str(print_temperature))
-        SaveSetting("ShockAnalyzer20", "main", "table", Str(tabla))
-        SaveSetting("ShockAnalyzer20", "main", "color_print", Str(color_print))
-        SaveSetting("ShockAnalyzer20", "main", "report_type", Str(report_type))
+        SaveSetting(app_name, "main", "path", ruta)
+        SaveSetting(app_name, "main", "test_name", test_Name)
+        SaveSetting(app_name, "main", "min_pwm", Str(min_PWM))
+        SaveSetting(app_name, "main", "vfd_maxspeed_ms", Str(vfd_maxspeed_ms))
+        SaveSetting(app_name, "main", "closed_loop", CStr(IIf(closed_loop, "1", "0")))
+        SaveSetting(app_name, "main", "kp", Str(Kp))
+        SaveSetting(app_name, "main", "ki", Str(Ki))
+        SaveSetting(app_name, "main", "thermocouple_offset", Str(thermocouple_offset))
+        SaveSetting(app_name, "main", "tc_filter", Str(tc_filter))
+        SaveSetting(app_name, "main", "show_zero_point_PFV", Str(show_zero_point_PFV))
+        SaveSetting(app_name, "main", "show_circles_PFV", Str(show_circles_PFV))
+        SaveSetting(app_name, "main", "enable_change_dir", Str(enable_change_dir))
+        SaveSetting(app_name, "main", "peak_max", Str(peak_max))
+        SaveSetting(app_name, "main", "comment", test_comment)
+        SaveSetting(app_name, "COMMS", "main_com", Str(puerto))
+        SaveSetting(app_name, "main", "language", idioma)
+        SaveSetting(app_name, "main", "units_force", Str(unitsForce))
+        SaveSetting(app_name, "main", "units_vel", Str(unitsVel))
+        SaveSetting(app_name, "main", "units_temp", Str(unitsTemp))
+        SaveSetting(app_name, "main", "single_test", Str(single_test))
+        SaveSetting(app_name, "main", "autosave", Str(autosave))
+        SaveSetting(app_name, "main", "maxlength", Str(maxLengthTime))
+        SaveSetting(app_name, "color", "thickness", Str(thickness))
+        SaveSetting(app_name, "color", "multispeed_color", Str(MultiSpeedColour))
+        SaveSetting(app_name, "main", "landscape", Str(apaisado))
+        SaveSetting(app_name, "main", "print_temperature", Str(print_temperature))
+        SaveSetting(app_name, "main", "table", Str(tabla))
+        SaveSetting(app_name, "main", "color_print", Str(color_print))
+        SaveSetting(app_name, "main", "report_type", Str(report_type))
 
         ' Only one radio button should be checked; if several were, the last one tested wins, and
         ' if none is, an empty string is saved.
@@ -69,48 +69,48 @@ Partial Friend Class frmMain
             strOptionx = "FVT"
         End If
 
-        SaveSetting("ShockAnalyzer20", "main", "optionx", strOptionx)
-        SaveSetting("ShockAnalyzer20", "main", "average", CStr(IIf(Average, 1, 0)))
-        SaveSetting("ShockAnalyzer20", "main", "adjust", CStr(IIf(stretch, 1, 0)))
-        SaveSetting("ShockAnalyzer20", "main", "show_temp", CStr(IIf(chkThermocouple.Checked, 1, 0)))
+        SaveSetting(app_name, "main", "optionx", strOptionx)
+        SaveSetting(app_name, "main", "average", CStr(IIf(Average, 1, 0)))
+        SaveSetting(app_name, "main", "adjust", CStr(IIf(stretch, 1, 0)))
+        SaveSetting(app_name, "main", "show_temp", CStr(IIf(chkThermocouple.Checked, 1, 0)))
 
-        SaveSetting("ShockAnalyzer20", "main", "spring", CStr(IIf(chkSpring.Checked, 1, 0)))
-        SaveSetting("ShockAnalyzer20", "main", "compensate", CStr(IIf(chkCompensate.Checked, 1, 0)))
+        SaveSetting(app_name, "main", "spring", CStr(IIf(chkSpring.Checked, 1, 0)))
+        SaveSetting(app_name, "main", "compensate", CStr(IIf(chkCompensate.Checked, 1, 0)))
 
-        SaveSetting("ShockAnalyzer20", "main", "invert_cell", Str(invert_cell))
+        SaveSetting(app_name, "main", "invert_cell", Str(invert_cell))
 
         'Save Dyno Information
-        SaveSetting("ShockAnalyzer20", "dyno", "dyno_name", dyno_name)
-        SaveSetting("ShockAnalyzer20", "dyno", "sensor_length", Str(sensor_length))
+        SaveSetting(app_name, "dyno", "dyno_name", dyno_name)
+        SaveSetting(app_name, "dyno", "sensor_length", Str(sensor_length))
 
-        SaveSetting("ShockAnalyzer20", "scale", "max_time", Str(MAX_SEC))
-        SaveSetting("ShockAnalyzer20", "scale", "max_speed", Str(MAX_SPEED))
-        SaveSetting("ShockAnalyzer20", "scale", "max_force", Str(MAX_FORCE))
+        SaveSetting(app_name, "scale", "max_time", Str(MAX_SEC))
+        SaveSetting(app_name, "scale", "max_speed", Str(MAX_SPEED))
+        SaveSetting(app_name, "scale", "max_force", Str(MAX_FORCE))
 
 
         ' This writes keys ch00_ to ch02_, so ch_max, ch_scale and ch_decs need at least three
         ' elements.
         For i As Short = 0 To 2
-            SaveSetting("ShockAnalyzer20", "channels", "ch0" & CInt(i) & "_max", Str(ch_max(i)))
-            SaveSetting("ShockAnalyzer20", "channels", "ch0" & CInt(i) & "_scale", Str(ch_scale(i)))
-            SaveSetting("ShockAnalyzer20", "channels", "ch0" & CInt(i) & "_decs", Str(ch_decs(i)))
+            SaveSetting(app_name, "channels", "ch0" & CInt(i) & "_max", Str(ch_max(i)))
+            SaveSetting(app_name, "channels", "ch0" & CInt(i) & "_scale", Str(ch_scale(i)))
+            SaveSetting(app_name, "channels", "ch0" & CInt(i) & "_decs", Str(ch_decs(i)))
         Next i
 
-        SaveSetting("ShockAnalyzer20", "main", "thr_filter", Str(thr_filter))
-        SaveSetting("ShockAnalyzer20", "main", "filter", Str(filter_size))
-        SaveSetting("ShockAnalyzer20", "main", "load_cell_delay", Str(load_cell_delay))
-        SaveSetting("ShockAnalyzer20", "main", "average_interp", Str(average_interp))
-        SaveSetting("ShockAnalyzer20", "main", "loop_peak_threshold", Str(loop_peak_threshold))
-        SaveSetting("ShockAnalyzer20", "main", "spring_offset", Str(latest_spring_offset))
-        SaveSetting("ShockAnalyzer20", "main", "spring_slope", Str(latest_spring_slope))
-        SaveSetting("ShockAnalyzer20", "main", "spring_test_date", spring_test_date.ToString())
+        SaveSetting(app_name, "main", "thr_filter", Str(thr_filter))
+        SaveSetting(app_name, "main", "filter", Str(filter_size))
+        SaveSetting(app_name, "main", "load_cell_delay", Str(load_cell_delay))
+        SaveSetting(app_name, "main", "average_interp", Str(average_interp))
+        SaveSetting(app_name, "main", "loop_peak_threshold", Str(loop_peak_threshold))
+        SaveSetting(app_name, "main", "spring_offset", Str(latest_spring_offset))
+        SaveSetting(app_name, "main", "spring_slope", Str(latest_spring_slope))
+        SaveSetting(app_name, "main", "spring_test_date", spring_test_date.ToString())
 
         Dim col As DataGridViewColumn
 
         For Each col In grd.Columns
             ' A hidden column is saved with width 0, so a single key holds both the width and the
             ' visibility.
-            SaveSetting("ShockAnalyzer20", "columns", col.Name, CStr(IIf(col.Visible, col.Width, 0)))
+            SaveSetting(app_name, "columns", col.Name, CStr(IIf(col.Visible, col.Width, 0)))
         Next col
 
     End Sub

@@ -613,27 +613,24 @@ salir:
   ''' raised to min_PWM. The function always returns 0.
   ''' </summary>
   Public Function UpdateSpeed(ByVal speed_UU As Single) As Single
-    Dim pwm_val As Long, Velocidad As Single
+    Dim pwm_val As Long
     ' Guards the division; the guard also overwrites the global setting.
     If vfd_maxspeed_ms = 0 Then vfd_maxspeed_ms = 1
     ' For example, 500 mm/s with coef_speed 1 and vfd_maxspeed_ms 2000 gives 255.75, stored as
     ' 256.
-    pwm_val = ToSystemUnits(speed_UU, UT.VEL) / vfd_maxspeed_ms * 1023
-    If pwm_val > 1023 Then pwm_val = 1023
+    pwm_val = ToSystemUnits(speed_UU, UT.VEL) / vfd_maxspeed_ms * MAX_PWM
+    If pwm_val > MAX_PWM Then pwm_val = MAX_PWM
     If pwm_val > 1 And pwm_val < min_PWM Then pwm_val = min_PWM
     SendCommand(CMD_PWM, pwm_val)
-    Velocidad = 0
-    UpdateSpeed = Velocidad
+    UpdateSpeed = 0
   End Function
 
   ''' <summary>
   ''' Weighted brightness of the three colour bytes; white gives 255.
   ''' </summary>
   Public Function Intensidad(ByVal color As Integer) As Integer
-    Dim r As Integer
-    r = (color And &HFF) * 0.15 + (color And &HFF00) / 256 * 0.5 + _
+    Intensidad = (color And &HFF) * 0.15 + (color And &HFF00) / 256 * 0.5 + _
         (color And &HFF0000) / 65536 * 0.35
-    Intensidad = r
   End Function
 
   ''' <summary>
@@ -648,21 +645,16 @@ salir:
   ''' 261.8 mm/s. Strokes below 1 are raised to 1 in the global itself.
   ''' </summary>
   Public Function CalculaVelocidad(ByVal rpm As Single, ByVal angulo As Single) As Single
-    Dim vel As Single
-
     If test_stroke < 1 Then test_stroke = 1
-    vel = ToUserUnits(rpm / 60 * (test_stroke * pi), modulo.UT.VEL)
-    CalculaVelocidad = vel
+    CalculaVelocidad = ToUserUnits(rpm / 60 * (test_stroke * pi), modulo.UT.VEL)
   End Function
 
   ''' <summary>
   ''' Zero PWM is sent twice; both sends are skipped while cargando or with serie off.
   ''' </summary>
   Public Sub StopMachine()
-    Dim pwm_val As Long
-    pwm_val = 0
-    SendCommand(CMD_PWM, pwm_val)
-    SendCommand(CMD_PWM, pwm_val)
+    SendCommand(CMD_PWM, 0)
+    SendCommand(CMD_PWM, 0)
   End Sub
 
   Public Sub SetDataScales()
@@ -674,7 +666,7 @@ salir:
   Public thr_filter As Integer = 0
   Public max_position As Single = -1.0E+8
   Public min_position As Single = +1.0E+8
-  Public pos_filter(15) As Single
+  Public pos_filter(MAX_FILTER) As Single
   Private condition As Boolean = False
 
   ''' <summary>
@@ -727,11 +719,11 @@ salir:
     ' min_position.
     Static last_index As Integer
     Static variation_threshold As Single = 0.0
-    Dim new_pos, velocidad As Single
+    Dim new_pos As Single
     Dim r, i As Integer
     pos_filter(0) = pos_in
     ' Cascade smoothing: each stage averages the stage before it with its own previous value, so
-    ' thr_filter must stay within pos_filter's 0..15.
+    ' thr_filter must stay within pos_filter's 0..MAX_FILTER.
     For i = 1 To thr_filter
       pos_filter(i) = (pos_filter(i - 1) + pos_filter(i)) / 2
     Next
@@ -745,7 +737,6 @@ salir:
     If speed_counter > 10000 Then speed_counter = 0 : speed_RPM = 0
     r = 0
     If condition Then
-      velocidad = max_position - new_pos
       If new_pos > max_position Then
         max_position = new_pos
         last_index = counter
@@ -760,7 +751,6 @@ salir:
         End If
       End If
     Else
-      velocidad = new_pos - min_position
       If new_pos < min_position Then
         min_position = new_pos
       Else

@@ -11,30 +11,22 @@ Partial Friend Class frmMain
     ''' tracking state from one call to the next and are only reset when a new sample starts.
     ''' </summary>
     Public Sub DataProcess(Optional ByVal im As Image = Nothing, Optional ByVal gr As Graphics = Nothing, Optional ByVal draw As Boolean = True)
-        Static bc As Integer = filter_size
-        Const dt As Double = 1 / 1000 'PERIODE STANDARD 1ms (1000Hz)
+        Const dt As Double = INTERVAL 'PERIODE STANDARD 1ms (1000Hz)
         Static val(50) As Double
         Static val_f(50) As Double
         Static Clear_screen As Boolean = False
-        Static val_old, v_m, val_curr, bg As Double
-        Static offset_force, old_pos, old_force, old_y, pos_factor As Double
+        Static val_old, v_m, val_curr As Double
         Static contador As Integer
         Dim no_draw As Boolean
         Dim analysing As Boolean = Not draw ' draw may be cleared below
-        Dim reset_value As Double
 
         ' Start of a new sample: the position and force stages are seeded with the first readings
         ' so the filters neither ramp up from zero nor keep an earlier test's readings.
         If primero And current_loop = 0 Then 'se empieza una nueva muestra
-            bc = filter_size
-            offset_force = 0
             position = 0
             val_old = canal(counter, 0)
-            old_pos = canal(counter, 0)
-            old_force = canal(counter, 1)
             temp = ToUserUnits(canal(counter, 2), UT.TEMP)
             If offset_temp > 0 Then temp -= 30
-            bg = 0
             For i As Integer = 0 To filter_size
                 val(i) = canal(counter, 0)
                 val_f(i) = canal(counter, 1)
@@ -87,13 +79,12 @@ Partial Friend Class frmMain
         val_curr = val(filter_size)
         ' Speed comes from successive filtered positions 1 ms apart and is positive when position
         ' decreases. For example, going from 10.0 to 9.9 gives 100 units per second.
-        v_m = (val_old - val_curr) / 0.001
+        v_m = (val_old - val_curr) / dt
         val_old = val_curr
-        old_force = force
         ' On the first sample of a run val_old was just seeded with the current position, so the
         ' derived speed would be meaningless and is forced to 0.
         If Not primero And counter > 0 Then
-            speed = ToUserUnits(CSng(v_m), UT.VEL)
+            speed = ToUserUnits(v_m, UT.VEL)
         Else
             speed = 0
         End If
@@ -112,9 +103,6 @@ Partial Friend Class frmMain
 
         no_draw = CheckNewTurn(val_curr, Clear_screen)
 
-        bg = v_m
-        old_pos = position
-        reset_value = pos_factor * position
         ' The spring offset and slope are kept in system units, so compensation has to run before
         ' the conversions to user units below.
         If chkCompensate.Checked Then
@@ -124,13 +112,8 @@ Partial Friend Class frmMain
         position = ToUserUnits(position, UT.POS)
         force = ToUserUnits(force, UT.FORCE)
 
-        old_y = reset_value
         ' Runs after the conversions so the X value is in user units.
         Choose_X_Value()
-
-        Dim TrueZone As Boolean = True
-
-        reset_value = IIf(modo = 3, position, speed) * scale_pos
 
         ' Time and peaks only advance during a counted loop of the speed being viewed;
         ' test_view_speed 0 accepts every speed, and so does the analysis that fills the rows.
@@ -153,9 +136,9 @@ Partial Friend Class frmMain
             End If
         End If
         If Not should_I_do_Average() Then
-            If modo <> 5 Then 'si estamos en modo PFV no se dibuja
+            If modo <> mode.PFV Then 'si estamos en modo PFV no se dibuja
                 If draw Then
-                    Draw_Line(gr, TrueZone)
+                    Draw_Line(gr, True)
                 End If
             End If
         End If
@@ -187,7 +170,7 @@ Partial Friend Class frmMain
             tiempo_fin_vuelta(current_loop) = counter
             If current_loop = 1 Then
                 ' Elapsed seconds are turned into a sample count at 1 kHz; 2.5 s gives 2500.
-                test_first_loop_sample = tiempo / (1 / 1000)
+                test_first_loop_sample = tiempo / INTERVAL
             End If
             Dim last As Integer
             'si es la primera vuelta el start es 0, y si no, el final de la vuelta anterior
@@ -219,15 +202,15 @@ Partial Friend Class frmMain
     Private Sub Choose_X_Value()
         ' The modo values match those set in optX_Click. Any other value leaves valorX unchanged.
         Select Case modo
-            Case 3, 4
+            Case mode.FPT, mode.FVT
                 valorX = tiempo
-            Case 0
+            Case mode.FP
                 valorX = position
-            Case 2
+            Case mode.FV
                 valorX = speed
-            Case 1
+            Case mode.FVP
                 valorX = Abs(speed)
-            Case 5
+            Case mode.PFV
                 valorX = Abs(speed)
         End Select
     End Sub
@@ -270,7 +253,7 @@ Partial Friend Class frmMain
     Private Sub Draw_Line(ByVal gr As Graphics, ByVal zona As Boolean, Optional ByVal last_point As Boolean = False)
         Static last_x, last_yf, last_yt, last_yv As Integer
         Dim visible As Boolean
-        Dim x As Integer = CInt(valorX * scaleX + ox)
+        Dim x As Integer = valorX * scaleX + ox
         If force > 1000000 Then
             force = 0
         End If
@@ -278,10 +261,10 @@ Partial Friend Class frmMain
         ' force.
         Dim yf As Integer = oy - force * scale_cell * IIf(invert_cell, -1, 1)
         Dim yt As Integer
-        Dim yv As Integer = oy - IIf(modo = 3, position, speed) * scale_pos
-        yt = CInt(oy - temp * scale_temp)
+        Dim yv As Integer = oy - IIf(modo = mode.FPT, position, speed) * scale_pos
+        yt = oy - temp * scale_temp
 
-        If modo = 0 Or modo = 3 Or should_I_do_Average() Then
+        If modo = mode.FP Or modo = mode.FPT Or should_I_do_Average() Then
             visible = Not primero
         Else
             visible = Not segundo
@@ -296,7 +279,7 @@ Partial Friend Class frmMain
             resetDibuja = False
         End If
         If visible Then
-            If (modo = 3 Or modo = 4) And Not gr Is Nothing Then
+            If (modo = mode.FPT Or modo = mode.FVT) And Not gr Is Nothing Then
                 If zona Then
                     If change Then
                         gr.DrawLine(Pens.Gold, last_x, last_yv, x, yv)
@@ -316,8 +299,8 @@ Partial Friend Class frmMain
             If zona And Not gr Is Nothing Then
                 gr.DrawLine(pr, last_x, last_yf, x, yf)
                 ' And binds tighter than Or here, so this reads (ver_puntos And pos = target_pos)
-                ' Or (modo = 5 And show_circles_PFV).
-                If ver_puntos And pos = target_pos Or modo = 5 And show_circles_PFV Then
+                ' Or (modo = mode.PFV And show_circles_PFV).
+                If ver_puntos And pos = target_pos Or modo = mode.PFV And show_circles_PFV Then
                     gr.DrawEllipse(pr, x - 3, yf - 3, 6, 6)
                     If last_point Then
                         gr.DrawEllipse(pr, last_x - 3, last_yf - 3, 6, 6)
@@ -338,11 +321,11 @@ Partial Friend Class frmMain
 
     Private Sub tmrRun_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tmrRun.Tick
         ActualizaImgConexion(conectado)
-        Static reconnect_time As Short = 3
+        Static reconnect_time As Short = RECONNECT_CONSTANT
 
         If COMM_Is_Connected() = 0 Then
             ' Only one reconnect is attempted per disconnection: the count stops at 0 until the
-            ' port reports connected again and resets it to 3.
+            ' port reports connected again and resets it to RECONNECT_CONSTANT.
             If reconnect_time Then
                 reconnect_time -= 1
                 If reconnect_time = 0 Then
@@ -350,7 +333,7 @@ Partial Friend Class frmMain
                 End If
             End If
         Else
-            reconnect_time = 3
+            reconnect_time = RECONNECT_CONSTANT
         End If
 
         If running Then
@@ -370,13 +353,13 @@ Partial Friend Class frmMain
         ' Ignored while the form is hidden so mode changes made during loading do not trigger a
         ' redraw.
         If Not Me.Visible Then Exit Sub
-        If optX_FP.Checked Then modo = 0
-        If optX_FPT.Checked Then modo = 3
-        If optX_FV.Checked Then modo = 2
-        If optX_FVP.Checked Then modo = 1
-        If optX_FVT.Checked Then modo = 4
+        If optX_FP.Checked Then modo = mode.FP
+        If optX_FPT.Checked Then modo = mode.FPT
+        If optX_FV.Checked Then modo = mode.FV
+        If optX_FVP.Checked Then modo = mode.FVP
+        If optX_FVT.Checked Then modo = mode.FVT
         If optX_PFV.Checked Then
-            modo = 5
+            modo = mode.PFV
             ' PFV mode always turns the width option off.
             chkWidth.Checked = False
         End If
@@ -619,10 +602,10 @@ Partial Friend Class frmMain
         ' Val only reads a dot as the decimal separator, and text that does not parse gives 0.
         vl = Replace(vl, ",", ".")
         If grd.Columns(e.ColumnIndex).Name = "spring_offset" Then
-            spring_offsets(e.RowIndex) = ToSystemUnits(CSng(Val(vl)), UT.FORCE)
+            spring_offsets(e.RowIndex) = ToSystemUnits(Val(vl), UT.FORCE)
         End If
         If grd.Columns(e.ColumnIndex).Name = "spring_slope" Then
-            spring_slopes(e.RowIndex) = ToSystemUnits(CSng(Val(vl)), UT.SLOPE)
+            spring_slopes(e.RowIndex) = ToSystemUnits(Val(vl), UT.SLOPE)
         End If
         If cambios Then
             ReDrawAll()

@@ -10,7 +10,7 @@ Partial Friend Class frmMain
     ' auxiliares para la calibracion del muelle
     ' auxiliares
 #End Region
-    Private n As Boolean
+    Private no_connection_warned As Boolean
     Private r As Integer
 
     Sub DrawAll(Optional ByRef im As Image = Nothing, Optional ByVal dibujar As Boolean = True, Optional ByVal solo_ensayo_numero_ As Integer = -1)
@@ -29,12 +29,12 @@ Partial Friend Class frmMain
         If cargando Then g.Dispose() : font.Dispose() : Exit Sub
         Me.Cursor = Cursors.WaitCursor
         ' En este caso dibujado directo con interpolacion linear entre puntos dibujados
-        If should_I_do_Average() Or modo = 5 Then grosor = thickness Else grosor = 1
-        ' Modes 0 and 2 put the origin in the middle because their X axis is drawn on both sides,
+        If should_I_do_Average() Or modo = mode.PFV Then grosor = thickness Else grosor = 1
+        ' Modes FP and FV put the origin in the middle because their X axis is drawn on both sides,
         ' mirrored below.
-        If modo = 0 Or modo = 2 Then ox = im.Width / 2 Else ox = ml
+        If modo = mode.FP Or modo = mode.FV Then ox = im.Width / 2 Else ox = ml
         ax = im.Width - ox - ml
-        If modo = 3 Or modo = 4 Then ox += offsetx * scaleX
+        If modo = mode.FPT Or modo = mode.FVT Then ox += offsetx * scaleX
         oy = im.Height / 2 + offsety * scale_cell : ay = im.Height / 2 ' origen o centro de las coordenadas
         If imprimiendo Then
             g.Clear(Color.White)
@@ -51,18 +51,18 @@ Partial Friend Class frmMain
         ' DIBUJAR LAS LINEAS VERTICALES Y LOS NUMEROS
         brox = New SolidBrush(ColorTranslator.FromOle(dotlines_color))
         pv.DashStyle = System.Drawing.Drawing2D.DashStyle.Dot
-        If (Not stretch Or modo <> 2) And (Not stretch Or modo <> 1) Then
+        If (Not stretch Or modo <> mode.FV) And (Not stretch Or modo <> mode.FVP) Then
             Dim posX As Single, pos2 As Double
             pos2 = 0
             If dibujar Then
                 Dim xx1, xx2 As Integer
                 xx1 = 0 : xx2 = ax
-                ' Mode 1 starts the grid at the left margin, to the left of the origin.
-                If modo = 1 Then xx1 = -ox : xx2 = ax - ox
+                ' Mode FVP starts the grid at the left margin, to the left of the origin.
+                If modo = mode.FVP Then xx1 = -ox : xx2 = ax - ox
                 For posX = xx1 To xx2 Step (scaleX * stepX)
                     g.DrawLine(pv, posX + ox, 0, posX + ox, im.Height)
                     g.DrawString(myFormat(pos2, dec_speed), font, brox, posX + ox, oy)
-                    If modo = 0 Or modo = 2 Then
+                    If modo = mode.FP Or modo = mode.FV Then
                         g.DrawLine(pv, ox - posX, 0, ox - posX, im.Height)
                         g.DrawString(myFormat(-pos2, dec_speed), font, brox, ox - posX, oy) ' linea central vertical y su negativo a la izquierda
                     End If
@@ -71,11 +71,11 @@ Partial Friend Class frmMain
             End If
             Dim cadX As String = ""
             Select Case modo
-                Case 0
+                Case mode.FP
                     cadX = str_pos
-                Case 1, 2
+                Case mode.FVP, mode.FV
                     cadX = str_speed
-                Case 3, 4
+                Case mode.FPT, mode.FVT
                     cadX = "s"
             End Select
             g.DrawString(cadX, font, brox, ox, oy + 10)
@@ -98,7 +98,7 @@ Partial Friend Class frmMain
             g.DrawString(str_force, font, bforce, ml, oy - 7, sf)
             bforce.Dispose()
             ' dibujamos los numeros para las lineas horizontales de pos, velocidad y aceleracion
-            If modo = 3 Or modo = 4 Then
+            If modo = mode.FPT Or modo = mode.FVT Then
                 If imprimiendo Then aa = Brushes.DarkOrange Else canal_ = 0 : aa = New SolidBrush(ColorTranslator.FromOle(ColorCanal(canal_, 1)))
                 pos2 = 0
                 For posY = 0 To (ay * 0.9) Step (scale_pos * step_pos)
@@ -108,7 +108,7 @@ Partial Friend Class frmMain
                     End If
                     pos2 += step_pos
                 Next posY
-                g.DrawString(IIf(modo = 4, str_speed, str_pos), font, aa, im.Width - 10, oy - 7, sf)
+                g.DrawString(IIf(modo = mode.FVT, str_speed, str_pos), font, aa, im.Width - 10, oy - 7, sf)
                 If Not imprimiendo Then aa.Dispose()
             End If
         End If
@@ -148,8 +148,7 @@ Partial Friend Class frmMain
     Sub DrawGraphs(ByVal im As Image, ByVal gr As Graphics, Optional ByVal draw As Boolean = True, Optional ByVal solo_ensayo_numero_ As Integer = -1)
         Dim M As Integer
         Dim fza_min, fza_max As Integer, fza1, fza2 As Single, pos_min_test, pos_max_test As Integer, pos_center As Single
-        Dim adv, aa As Boolean, vueltas_destino, vueltas_multi As Integer
-        Dim present_time As Double = VB.Timer
+        Dim adv As Boolean, vueltas_destino, vueltas_multi As Integer
         Call Me.InitAllTests(draw)
         total_tests = grd.RowCount
         If total_tests = 0 Then HideCursor()
@@ -169,7 +168,7 @@ Partial Friend Class frmMain
                     ' Averages are reset only while at least OVERHEAD_SAMPLES samples remain. Near
                     ' the end of the data they are kept instead.
                     If test_length - counter >= OVERHEAD_SAMPLES Then init_averages() ' si ya estamos casi en el final sin aporte de datos, paramos el dibujo de las medias
-                    If draw And stretch And (modo = 2 Or modo = 1) Then Me.CalcScales()
+                    If draw And stretch And (modo = mode.FV Or modo = mode.FVP) Then Me.CalcScales()
                     vueltas_multi = Val(parse(multi_test, ";"))
                     modulo.vueltas_multi = vueltas_multi  ' aqui se va actualizando en la propia muestra por si hay varios pasos que la variable anterior sirve de marca
                     ' A step count of zero or less puts no loop limit on this pass, so it runs
@@ -178,7 +177,7 @@ Partial Friend Class frmMain
                     Do While counter < test_length And current_loop < vueltas_destino
                         Call DataProcess(im, gr, draw)
                     Loop ' para el dibujo de la muestra
-                    If should_I_do_Average() And (modo <> 5) Then
+                    If should_I_do_Average() And (modo <> mode.PFV) Then
                         ' The average is drawn only if at least one loop was read in this pass.
                         If current_loop > 0 Then
                             If draw And AverageLoops() Then
@@ -190,8 +189,6 @@ Partial Friend Class frmMain
                         End If
                     End If
                     If adv = True Then
-                        aa = cargando : cargando = True
-                        cargando = aa
                         pos_min_test = ToUserUnits(test_min_length - test_center, UT.VEL) * scaleX
                         pos_max_test = ToUserUnits(test_max_length - test_center, UT.VEL) * scaleX
                         pos_center = ToSystemUnits(maxPos, UT.POS) + test_center
@@ -203,13 +200,13 @@ Partial Friend Class frmMain
                             fza_min = (ToUserUnits(fza1, UT.FORCE) * scale_cell) * IIf(invert_cell, -1, 1)
                             fza_max = (ToUserUnits(fza2, UT.FORCE) * scale_cell) * IIf(invert_cell, -1, 1)
                         End If
-                        ' The spring line is drawn only in mode 0.
-                        If draw And modo = 0 And chkSpring.Checked Then gr.DrawLine(pa, ox + pos_min_test, oy - fza_min, ox + pos_max_test, oy - fza_max)
+                        ' The spring line is drawn only in mode FP.
+                        If draw And modo = mode.FP And chkSpring.Checked Then gr.DrawLine(pa, ox + pos_min_test, oy - fza_min, ox + pos_max_test, oy - fza_max)
                     End If
                     ' Cleared after the first pass, so the spring line is drawn once per test even
                     ' when it has several speed steps.
                     adv = False
-                    If modo = 5 Then DrawPeakForceVelocityGraph(gr, vueltas_destino, True) : DrawPeakForceVelocityGraph(gr, vueltas_destino, False)
+                    If modo = mode.PFV Then DrawPeakForceVelocityGraph(gr, vueltas_destino, True) : DrawPeakForceVelocityGraph(gr, vueltas_destino, False)
                     If draw Then
                         parse(cadena_maxspeed, ";")
                     Else
@@ -275,7 +272,7 @@ Partial Friend Class frmMain
 
     ' Dibuja el promedio de cada ciclo para hallar la maxima banda de exito linear del amortiguador
     Private Sub DrawAverageLoops(ByVal gr As Graphics, ByVal max_min As Boolean)
-        Dim J As Integer, pos_antes, pos_despues, force_antes, speed_antes, force_despues, speed_despues, force_anterior, maxspeed_anterior, max_interp As Single
+        Dim J As Integer, pos_antes, pos_despues, force_antes, speed_antes, force_despues, speed_despues, max_interp As Single
         primero = True
         ' Walks a quarter cycle outward from the speed peak: one index forward (peak + pos + 1)
         ' and one backward (peak - pos). Each drawn point is the mean of the pair, so both sides
@@ -435,7 +432,7 @@ Partial Friend Class frmMain
             Loop
             ' Room for maxLengthTime × 1000 samples in each of three channels, or for all of a
             ' test recorded with a longer maximum.
-            ReDim canal(Math.Max(maxLengthTime * 1000, test_length), 3)
+            ReDim canal(Math.Max(maxLengthTime * SAMPLES_PER_SECOND, test_length), 3)
             ReDim averages(average_interp, 2)
             Dim row_ As Short = 0
             Do

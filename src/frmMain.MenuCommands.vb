@@ -218,9 +218,6 @@ Partial Friend Class frmMain
 	End Sub
 	
 	Private Sub frmMain_Closing(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-		' Cancel goes through a Short and back, so the closing decision is unchanged.
-		Dim Cancel As Short = eventArgs.Cancel
-		
 		' The exit command must be sent before the connection is closed.
 		SendCommand(COMMANDS.SALIR, 0)
 		commsDLL.COMM_Close_Connection()
@@ -229,8 +226,6 @@ Partial Friend Class frmMain
 		
 		' Guardar la configuración
 		ExtComms.ECOMM_Save_Config()
-		
-		eventArgs.Cancel = Cancel
 	End Sub
 	
 	Private Sub frmMain_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Closed
@@ -481,8 +476,8 @@ Partial Friend Class frmMain
 		If VB.Timer < ultimo_ensayo + 0.4 Then Exit Sub
 		ultimo_ensayo = VB.Timer
 		
-		If conectado = 0 And Not n Then
-			n = True
+		If conectado = 0 And Not no_connection_warned Then
+			no_connection_warned = True
 			If MsgBox(msg(43), MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question) = MsgBoxResult.No Then Exit Sub
 		End If
 		
@@ -509,7 +504,7 @@ Partial Friend Class frmMain
 					End If
 					
 					Call añadirEnsayo(test_Name)
-					test_sensor_length = CShort(sensor_length)
+					test_sensor_length = sensor_length
 					
 					Call StartTestProcess(False)
 					current_loop = 0
@@ -671,7 +666,7 @@ Salir:
 		Loop
 		
 		' The upper bound is inclusive, so maxLengthTime 10 gives 10001 rows with three columns.
-		ReDim canal(maxLengthTime * 1000, 2)
+		ReDim canal(maxLengthTime * SAMPLES_PER_SECOND, 2)
 		ReDim averages(average_interp, 2)
 		
 		total_tests = 0

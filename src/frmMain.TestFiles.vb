@@ -12,9 +12,9 @@ Partial Friend Class frmMain
 
 		Dim resultado As String
 
-		resultado = "ShockAnalyzer V27-DEC-2017" & vbCrLf
+		resultado = "ShockAnalyzer V" & fecha_software & vbCrLf
 
-		resultado &= "version=2.0.14.1" & vbCrLf
+		resultado &= "version=" & version_software & vbCrLf
 		resultado &= "name=" & row.Cells("name").Value & vbCrLf
 		resultado &= "max_time=" & row.Cells("Time").Value & vbCrLf
 		resultado &= "max_speed=" & row.Cells("Vmax").Value & vbCrLf
@@ -201,12 +201,8 @@ ErrorEscritura:
 	Private Overloads Function añadirEnsayo(ByRef nombre As String) As DataGridViewRow
 		Dim current_row As DataGridViewRow
 
-		Dim n As Short
-
 		' The new test becomes the current one, with index total_tests - 1.
 		total_tests = total_tests + 1
-
-		n = total_tests
 
 		current_test = total_tests - 1
 
@@ -232,7 +228,7 @@ ErrorEscritura:
 
 		' One row per sample for each of the three channels. With maxlength 50, that gives indices
 		' 0 to 50000 per channel.
-		ReDim canal(maxLengthTime * 1000, 2)
+		ReDim canal(maxLengthTime * SAMPLES_PER_SECOND, 2)
 		ensayos.Add(canal)
 
 		cargando = True
@@ -244,7 +240,7 @@ ErrorEscritura:
 		current_row.Cells("sensor_length").Value = Str(test_sensor_length)
 		current_row.Cells("type").Value = test_gear_type
 		' Three channels matches the three columns of canal that the save routines write.
-		current_row.Cells("channels").Value = CShort(3)
+		current_row.Cells("channels").Value = ch_count
 		current_row.Cells("multi").Value = multi_test
 		cargando = False
 
@@ -382,8 +378,8 @@ ErrorEscritura:
 		ch_decs(2) = Val(GetSetting(app_name, "channels", "ch02_decs", "0"))
 
 		thr_filter = Val(GetSetting(app_name, "main", "thr_filter", "7"))
-		' Only an upper limit is enforced, so values of 15 or less pass through unchanged.
-		If (thr_filter > 15) Then thr_filter = 15
+		' Only an upper limit is enforced, so values of MAX_FILTER or less pass through unchanged.
+		If (thr_filter > MAX_FILTER) Then thr_filter = MAX_FILTER
 		filter_size = Val(GetSetting(app_name, "main", "filter", "15"))
 		load_cell_delay = Val(GetSetting(app_name, "main", "load_cell_delay", "7"))
 		average_interp = Val(GetSetting(app_name, "main", "average_interp", "120"))

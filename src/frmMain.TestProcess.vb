@@ -91,9 +91,9 @@ Partial Friend Class frmMain
         ' This writes keys ch00_ to ch02_, so ch_max, ch_scale and ch_decs need at least three
         ' elements.
         For i As Short = 0 To 2
-            SaveSetting(app_name, "channels", "ch0" & CInt(i) & "_max", Str(ch_max(i)))
-            SaveSetting(app_name, "channels", "ch0" & CInt(i) & "_scale", Str(ch_scale(i)))
-            SaveSetting(app_name, "channels", "ch0" & CInt(i) & "_decs", Str(ch_decs(i)))
+            SaveSetting(app_name, "channels", "ch0" & i & "_max", Str(ch_max(i)))
+            SaveSetting(app_name, "channels", "ch0" & i & "_scale", Str(ch_scale(i)))
+            SaveSetting(app_name, "channels", "ch0" & i & "_decs", Str(ch_decs(i)))
         Next i
 
         SaveSetting(app_name, "main", "thr_filter", Str(thr_filter))
@@ -183,7 +183,6 @@ Partial Friend Class frmMain
             ResetFilters()
             min_position = test_min_length
             test_length = Val(.Cells("length").Value)
-            test_gear_type = Val(.Cells("type").Value)
             test_gear_type = Val(.Cells("type").Value)
             test_sensor_length = Val(.Cells("sensor_length").Value)
             test_direction = Val(.Cells("direction").Value)
@@ -321,10 +320,6 @@ Partial Friend Class frmMain
 
         End Try
 
-
-        If conectado = 0 Then
-        End If
-
         ' The read timer is started whether or not the port opened. Callers learn the result from
         ' serie, because this function returns True in every case.
         tmrReadCommData.Enabled = True
@@ -338,31 +333,31 @@ Partial Friend Class frmMain
         OpenPort = True
 
     End Function
-    Private Sub Cambiar_dir(ByRef dir_Renamed As String)
+    Private Sub Cambiar_dir(ByRef directorio As String)
         ' The first pass tries the given folder (the system's temporary folder if it is empty). If
         ' ChDir fails, the error is shown and the second pass falls back to it. If both fail, ruta ends up as
         ' "".
         For aux As Short = 1 To 2
-            If dir_Renamed = "" Then dir_Renamed = System.IO.Path.GetTempPath()
+            If directorio = "" Then directorio = System.IO.Path.GetTempPath()
 
             On Error Resume Next
             ' MkDir fails when the folder already exists, so its error is ignored.
-            MkDir(dir_Renamed)
+            MkDir(directorio)
             On Error GoTo 0
 
             On Error Resume Next
-            ChDir(dir_Renamed)
+            ChDir(directorio)
             If Err.Number <> 0 Then
                 MsgBox(Err.Description(), MsgBoxStyle.Information)
-                dir_Renamed = ""
+                directorio = ""
             Else
                 Exit For
             End If
             On Error GoTo 0
         Next aux
-        ' dir_Renamed is ByRef, so the caller's variable is changed as well.
-        ruta = dir_Renamed
-        Me.Text = "ShockAnalyzer. V2.0.14.1  " & dir_Renamed
+        ' directorio is ByRef, so the caller's variable is changed as well.
+        ruta = directorio
+        Me.Text = "ShockAnalyzer. V" & version_software & "  " & directorio
     End Sub
 
     Private Sub curva_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles curva.DoubleClick
@@ -414,15 +409,14 @@ Partial Friend Class frmMain
         End If
     End Sub
     Private Function EnsayoVacio() As Boolean
-        Dim sumas, max_, factor As Single
+        Dim sumas, max_ As Single
         ' Only column 0 of canal is read, over rows 1 to test_length: a test is empty when the
         ' mean of those readings stays under a fifth of their maximum.
-        factor = test_length
         For i As Integer = 1 To test_length
             sumas = sumas + canal(i, 0)
             If canal(i, 0) > max_ Then max_ = canal(i, 0)
         Next i
-        If sumas < (max_ * factor * 0.2) Then
+        If sumas < (max_ * test_length * 0.2) Then
             EnsayoVacio = True
         End If
     End Function

@@ -24,9 +24,9 @@ Partial Friend Class frmMain
                 eco = True
                 conectado = 1
                 ActualizaImgConexion(1)
-                version = CSng(Val(Mid(res.ToString, 6, 3)))
+                version = Val(Mid(res.ToString, 6, 3))
 
-                connection_timeout = CShort(5000)
+                connection_timeout = TIMEOUT_VALUE
                 first_message = False
             End If
         Else
@@ -61,7 +61,7 @@ Partial Friend Class frmMain
         ReDrawAll()
     End Sub
     Private Sub chkMulticolor_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMulticolor.CheckedChanged
-        MultiSpeedColour = CInt(chkMulticolor.Checked)
+        MultiSpeedColour = chkMulticolor.Checked
         mnMultiColor.Checked = chkMulticolor.Checked
         ReDrawAll()
     End Sub

@@ -19,7 +19,7 @@ Partial Friend Class frmMain
         Dim df As New SaveFileDialog
         With df
             ' The export uses the row selected in the grid and overwrites current_test with it.
-            current_test = CShort(grd.CurrentRow.Index)
+            current_test = grd.CurrentRow.Index
             .FileName = CStr(grd.CurrentRow.Cells("name").Value)
             .DefaultExt = "*.csv"
             .Title = msg(26)
@@ -78,7 +78,7 @@ Partial Friend Class frmMain
                             ' From the second sample on, speed is the position change over one sample
                             ' period with delta_time in milliseconds: 0.5 over 2 ms gives 250 per
                             ' second. Sample 0 keeps the value computed from the start angle.
-                            If i > 0 Then speed = CSng((canal(i, 0) - canal(i - 1, 0)) / (delta_time / 1000))
+                            If i > 0 Then speed = (canal(i, 0) - canal(i - 1, 0)) / (delta_time / 1000)
                             Print(1, CStr(speed) & separator)
                         Case 3
                             Print(1, CStr(ToUserUnits(canal(i, 1), UT.FORCE)) & separator)
@@ -104,7 +104,7 @@ Partial Friend Class frmMain
         Dim df As New SaveFileDialog
 
         With df
-            current_test = CShort(grd.CurrentRow.Index)
+            current_test = grd.CurrentRow.Index
             .FileName = CStr(grd.CurrentRow.Cells("name").Value)
             .DefaultExt = "*.txt"
             .Title = msg(26)
@@ -137,7 +137,7 @@ Partial Friend Class frmMain
 
         ' Averaging and stretch are forced on for this redraw of the current test, whose
         ' accumulated mSpeed, mForce and vueltas_pos are read below. The previous settings are
-        ' restored at 159.
+        ' restored once they are read.
         Average = True
         stretch = True
 
@@ -253,7 +253,7 @@ Partial Friend Class frmMain
 
     Private Sub chkMove_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkMove.CheckedChanged
         If chkMove.Checked Then
-            SendCommand(207, min_PWM)
+            SendCommand(CMD_PWM, min_PWM)
         Else
             StopMachine()
         End If
@@ -278,44 +278,38 @@ Partial Friend Class frmMain
     ' Milliseconds between samples.
     Private Const delta_time As Double = INTERVAL * 1000
     Private Sub tmrReadCommData_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tmrReadCommData.Tick
-        Dim j As Single
-        Dim aux_long As Long
+        Dim reading As Single
+        Dim next_sample As Long
 
         Static last_ag_max As Single
         Static sumIfirst As Integer = 0
-        Static sumI(20) As Single
-
-        Static sum2 As Integer = 5
-        Static PWM As Integer = 0
-        Dim CommandCounter As Integer = 0
 
         Dim i As Short
         Dim value_pos As Single
 
         ' Drains every queued sample on each tick, so one tick may process many samples.
         While (commsDLL.COMM_Get_FIFO_Size <> 0)
-            CommandCounter = CommandCounter + 1
             FIFO_samples = FIFO_samples + 1
             'GET ALL CHANNELS
             For i = 2 To 0 Step -1
-                If i = 0 Then aux_long = 1 Else aux_long = 0
+                If i = 0 Then next_sample = 1 Else next_sample = 0
                 ch_raw(i) = commsDLL.COMM_Get_CH_Raw(i)
-                j = commsDLL.COMM_Get_CH_Value(i, aux_long)
-                If i = 2 Then If IR_com(0) > 0 Then j = ExtComms.COMM_Get_CH_Value(ExtComms.COMMS_ENUM.COMM_IR0, 0)
+                reading = commsDLL.COMM_Get_CH_Value(i, next_sample)
+                If i = 2 Then If IR_com(0) > 0 Then reading = ExtComms.COMM_Get_CH_Value(ExtComms.COMMS_ENUM.COMM_IR0, 0)
 
-                ch_value(i) = j
+                ch_value(i) = reading
                 AddRealTimeValue(i, ch_value(i))
 
 
                 ' Spring tests record only channels 0 and 1.
                 If spring_test And i < 2 Then
-                    frmData.DefInstance.addSample(counter, CShort(i), ch_value(i))
+                    frmData.DefInstance.addSample(counter, i, ch_value(i))
                 End If
 
                 If running Then
-                    ' Samples beyond maxLengthTime * 1000 are not stored. The check at 327 then
-                    ' ends the test.
-                    If counter < (maxLengthTime * 1000) Then
+                    ' Samples beyond maxLengthTime * SAMPLES_PER_SECOND are not stored. The check
+                    ' on counter below then ends the test.
+                    If counter < (maxLengthTime * SAMPLES_PER_SECOND) Then
                         canal(counter, i) = ch_value(i)
                     End If
                     If i = 0 Then
@@ -329,7 +323,7 @@ Partial Friend Class frmMain
             ' milliseconds: 0.2 in 1 ms gives 200 per second.
             ag = (value_pos - last_tick_pos) / (delta_time / 1000)
             ' Readings of 10 or below are recorded as 0.
-            If speed_RPM > max_peak_rpm Then max_peak_rpm = CSng(IIf(speed_RPM > 10, speed_RPM, 0))
+            If speed_RPM > max_peak_rpm Then max_peak_rpm = IIf(speed_RPM > 10, speed_RPM, 0)
 
             'cals min and max of position and force
             If frmData.DefInstance.Visible Then IsPositionMax(ch_value(0))
@@ -349,17 +343,17 @@ Partial Friend Class frmMain
             ' stored as 0.
             If max_peak_force < aForce_pico Then
                 peak_detected = True
-                max_peak_force = CSng(IIf(aForce_pico > 2, aForce_pico, 0))
+                max_peak_force = IIf(aForce_pico > 2, aForce_pico, 0)
                 aForce_pico = 0
             End If
             If min_peak_force < aForce_pico_min Then
                 peak_detected = True
-                min_peak_force = CSng(IIf(aForce_pico_min > 2, aForce_pico_min, 0))
+                min_peak_force = IIf(aForce_pico_min > 2, aForce_pico_min, 0)
                 aForce_pico_min = 0
             End If
             If max_peak_speed < last_ag_max Then
                 peak_detected = True
-                max_peak_speed = CSng(IIf(last_ag_max > 0.01, last_ag_max, 0))
+                max_peak_speed = IIf(last_ag_max > 0.01, last_ag_max, 0)
                 last_ag_max = 0
             End If
             'classic 
@@ -376,7 +370,7 @@ Partial Friend Class frmMain
             End If
 
             If spring_test Or running Then
-                If running And counter >= (maxLengthTime * 1000) Then
+                If running And counter >= (maxLengthTime * SAMPLES_PER_SECOND) Then
                     running = False
                     StopMachine()
                     frmRunning_.Close()
@@ -390,7 +384,7 @@ Partial Friend Class frmMain
 
             ' Refreshed for every sample received. A tick with an empty FIFO leaves it unchanged
             ' for CheckConnection.
-            connection_timeout = 5000
+            connection_timeout = TIMEOUT_VALUE
         End While
 
         CheckConnection()
@@ -429,7 +423,6 @@ err1:
     End Sub
 
     Private Sub ImportTest(ByRef filename As String)
-        Dim strFichero As String
         Dim i As Integer, i_old As Integer
         Dim j As Integer
         Dim line As String
@@ -469,16 +462,11 @@ err1:
             cargando = True
             counter = 0
 
-            strFichero = CStr(0)
             Dim position As Integer = -1, force As Integer = -1, sample As Integer = -1
             Dim multi As Integer = -1, offset_force As Integer = -1
             Dim offset As Integer = 0
 
-            Dim mylines As String
-
-
-            mylines = reader.ReadLine()
-            line = mylines
+            line = reader.ReadLine()
             line = line.Replace(" ", "")
 
             'obtener la posicion de cada parametro 
@@ -507,28 +495,27 @@ err1:
             Loop
             i = 0
             Do While reader.Peek >= 0
-                mylines = reader.ReadLine()
-                line = mylines
+                line = reader.ReadLine()
                 line = line.Replace(" ", "")
                 j = 0
                 Do While j < 15 And InStr(line, ";") > 0
                     parse(line, stramp, ";")
                     Select Case j
                         Case sample
-                            canal(i, 2) = CSng(Val(line))
+                            canal(i, 2) = Val(line)
                         Case position
-                            canal(i, 0) = CSng(Val(line))
+                            canal(i, 0) = Val(line)
                         Case force
                             ' An offset column before this one has given this row's offset; one after
                             ' it takes its offset off itself.
-                            canal(i, 1) = CSng(Val(line) - IIf(offset_force < force, offset, 0))
+                            canal(i, 1) = Val(line) - IIf(offset_force < force, offset, 0)
                         Case multi
                             ' Commas become semicolons so the list can be split per entry below. The
                             ' value from the last row wins.
                             line = line.Replace(",", ";")
                             row.Cells("multi").Value = line
                         Case offset_force
-                            offset = CInt(Val(line))
+                            offset = Val(line)
                             canal(i, 1) = canal(i, 1) - offset
                     End Select
                     line = stramp
@@ -574,23 +561,20 @@ err1:
         Dim av_FIRST_index As Single, av_second_index As Single
         Dim AV_FIRST_pos As Single, AV_FIRST_force As Single, AV_FIRST_speed As Single
         Dim av_second_pos As Single, av_second_force As Single, av_second_speed As Single
-        Dim str_stretch As Single
-        Dim str_pos As Single, str_force As Single
-        Dim str_cont As Short
+        Dim interp_speed As Single
+        Dim interp_pos As Single, interp_force As Single
+        Dim interp_index As Short
 
         If end_sample <= start_sample Or av_cont = 0 Then Exit Sub
 
         Dim speed_compare_max As Single, speed_compare_min As Single
 
-        Dim av_ratio As Single
-        av_ratio = av_cont / average_interp
-
-        For str_cont = 0 To average_interp
+        For interp_index = 0 To average_interp
             ' Resamples the av_cont collected samples onto average_interp + 1 evenly spaced
-            ' points. With av_cont 50, average_interp 100 and str_cont 3 the index is 1.5, so
-            ' entries 1 and 2 are mixed half and half. At str_cont = average_interp the index
+            ' points. With av_cont 50, average_interp 100 and interp_index 3 the index is 1.5, so
+            ' entries 1 and 2 are mixed half and half. At interp_index = average_interp the index
             ' reaches av_cont + 1, so aPos, aForce and aSpeed need that many entries.
-            av_second_index = av_cont * str_cont / average_interp 'index to interpolate
+            av_second_index = av_cont * interp_index / average_interp 'index to interpolate
             av_FIRST_index = Fix(av_second_index) 'index to interpolate
             av_second_index = av_second_index - av_FIRST_index
 
@@ -602,35 +586,36 @@ err1:
             av_second_force = aForce(av_FIRST_index + 1)
             av_second_speed = aSpeed(av_FIRST_index + 1)
 
-            str_pos = AV_FIRST_pos * (1 - av_second_index) + av_second_pos * av_second_index
-            str_force = AV_FIRST_force * (1 - av_second_index) + av_second_force * av_second_index
-            str_stretch = AV_FIRST_speed * (1 - av_second_index) + av_second_speed * av_second_index
+            interp_pos = AV_FIRST_pos * (1 - av_second_index) + av_second_pos * av_second_index
+            interp_force = AV_FIRST_force * (1 - av_second_index) + av_second_force * av_second_index
+            interp_speed = AV_FIRST_speed * (1 - av_second_index) + av_second_speed * av_second_index
 
             If chkCompensate.Checked Then
                 ' Subtracts the linear spring force, offset plus slope times position.
-                str_force = str_force - (test_spring_offset + test_spring_slope * str_pos)
+                interp_force = interp_force - (test_spring_offset + test_spring_slope * interp_pos)
             End If
       
-            mPos(str_cont) = mPos(str_cont) + ToUserUnits(str_pos, UT.VEL)
-            mForce(str_cont) = mForce(str_cont) + ToUserUnits(str_force, UT.FORCE)
-            mSpeed(str_cont) = mSpeed(str_cont) + str_stretch
+            mPos(interp_index) = mPos(interp_index) + ToUserUnits(interp_pos, UT.VEL)
+            mForce(interp_index) = mForce(interp_index) + ToUserUnits(interp_force, UT.FORCE)
+            mSpeed(interp_index) = mSpeed(interp_index) + interp_speed
 
             ' Both extremes start at 0, so pos_max_speed changes only for positive speeds and
             ' pos_min_speed only for negative ones. ElseIf lets one point set only one of them.
-            If speed_compare_max < str_stretch Then
-                speed_compare_max = str_stretch
-                pos_max_speed = str_cont
-            ElseIf speed_compare_min > str_stretch Then
-                speed_compare_min = str_stretch
-                pos_min_speed = str_cont
+            If speed_compare_max < interp_speed Then
+                speed_compare_max = interp_speed
+                pos_max_speed = interp_index
+            ElseIf speed_compare_min > interp_speed Then
+                speed_compare_min = interp_speed
+                pos_min_speed = interp_index
             End If
 
             ' Counts the passes that hit each point so ExportSpeed can divide the sums.
-            vueltas_pos(str_cont) = vueltas_pos(str_cont) + 1
-            zonas(str_cont) = True
+            vueltas_pos(interp_index) = vueltas_pos(interp_index) + 1
+            zonas(interp_index) = True
         Next
 
-        ' Clears the collected buffer, so a further call exits at 509 until new samples arrive.
+        ' Clears the collected buffer, so a further call exits at its first check until new samples
+        ' arrive.
         av_cont = 0
 
     End Sub
@@ -638,18 +623,18 @@ err1:
         'create array for languages depending on loaded language
         If cargando Then
             ' Labels are rebuilt only while cargando is set.
-            Dim m_USER_LABELS(2) As String
-            m_USER_LABELS(0) = msg(176)
-            m_USER_LABELS(1) = msg(177)
-            m_USER_LABELS(2) = msg(178)
-            InitUserLabels(m_USER_LABELS)
+            Dim user_labels(2) As String
+            user_labels(0) = msg(176)
+            user_labels(1) = msg(177)
+            user_labels(2) = msg(178)
+            InitUserLabels(user_labels)
         End If
         '----------------
 
         Select Case user
-            ' READONLY disables editing and running. SPRINGTEST allows tests but not
-            ' configuration, load cell or zeroing. TECHNICIAN enables everything. Any other user
-            ' value leaves the controls unchanged.
+            ' OPE disables editing and running. ENG allows tests but not configuration, load cell
+            ' or zeroing. ADM enables everything. Any other user value leaves the controls
+            ' unchanged.
             Case P_USER.OPE
                 mnConfiguracion.Enabled = False
                 mnLoadCell.Enabled = False

@@ -99,7 +99,7 @@ Public Class frmConfiguracion
         enable_change_dir = IIf(chkChangeDir.Checked, 1, 0)
         If chkPasswords.Checked <> passEnabled Then
             passEnabled = chkPasswords.Checked
-            SaveSetting("ShockAnalyzer20", "admin", "password_enabled", IIf(passEnabled, "1", "0"))
+            SaveSetting(app_name, "admin", "password_enabled", IIf(passEnabled, "1", "0"))
         End If
 
         dyno_name = txtDynoName.Text

@@ -26,7 +26,7 @@ Public Class frmLoadCell
 
     Private Sub cmdZero_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdZero.Click
         loadcell_zero = ch_raw(1)
-        SaveSetting("ShockAnalyzer20", "channels", "ch01_zero", Str(loadcell_zero))
+        SaveSetting(app_name, "channels", "ch01_zero", Str(loadcell_zero))
         SetDataScales()
     End Sub
 
@@ -47,7 +47,7 @@ Public Class frmLoadCell
         End If
 
         ch_scale(1) = peso / diferencia
-        SaveSetting("ShockAnalyzer20", "channels", "ch01_scale", Str(ch_scale(1)))
+        SaveSetting(app_name, "channels", "ch01_scale", Str(ch_scale(1)))
         SetDataScales()
     End Sub
 

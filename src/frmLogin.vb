@@ -31,10 +31,10 @@ Public Class frmLogin
 
         If optUser1.Checked Then
             nuevo = P_USER.ENG
-            clave = GetSetting("ShockAnalyzer20", "admin", "engineer")
+            clave = GetSetting(app_name, "admin", "engineer")
         ElseIf optUser2.Checked Then
             nuevo = P_USER.ADM
-            clave = GetSetting("ShockAnalyzer20", "admin", "administrator")
+            clave = GetSetting(app_name, "admin", "administrator")
         End If
 
         If nuevo = P_USER.OPE OrElse CheckPassword(txtPassword.Text, clave) Then

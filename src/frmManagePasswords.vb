@@ -31,7 +31,7 @@ Public Class frmManagePasswords
         If retval = Windows.Forms.DialogResult.Yes Then
             MessageBox.Show(Regex.Unescape(msg(194)), msg(193), _
                                            MessageBoxButtons.OK, MessageBoxIcon.Information)
-            SaveSetting("ShockAnalyzer20", "admin", "password_enabled", "0")
+            SaveSetting(app_name, "admin", "password_enabled", "0")
             passEnabled = False
             Me.Close()
         End If
@@ -41,9 +41,9 @@ Public Class frmManagePasswords
         Dim val As Boolean = True
         Select Case user
             Case Is = 1
-                If CheckPassword(txtOldPass.Text, GetSetting("ShockAnalyzer20", "admin", "engineer")) Then
+                If CheckPassword(txtOldPass.Text, GetSetting(app_name, "admin", "engineer")) Then
                     If txtNewPass.Text = txtNewPass2.Text Then
-                        SaveSetting("ShockAnalyzer20", "admin", "engineer", HashPassword(txtNewPass.Text))
+                        SaveSetting(app_name, "admin", "engineer", HashPassword(txtNewPass.Text))
                         MessageBox.Show(msg(195), msg(191))
                     Else
                         MessageBox.Show(msg(197), msg(179), MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -54,9 +54,9 @@ Public Class frmManagePasswords
                     val = False
                 End If
             Case Is = 2
-                If CheckPassword(txtOldPass.Text, GetSetting("ShockAnalyzer20", "admin", "administrator")) Then
+                If CheckPassword(txtOldPass.Text, GetSetting(app_name, "admin", "administrator")) Then
                     If txtNewPass.Text = txtNewPass2.Text Then
-                        SaveSetting("ShockAnalyzer20", "admin", "administrator", HashPassword(txtNewPass.Text))
+                        SaveSetting(app_name, "admin", "administrator", HashPassword(txtNewPass.Text))
                         MessageBox.Show(msg(195), msg(191))
                     Else
                         MessageBox.Show(msg(197), msg(179), MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -22,7 +22,7 @@ Public Class frmManagePasswords
     Private Sub frmManagePasswords_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ChangeLanguage(Me)
         Me.lblUserLogged.Text &= " " & user_s(user)
-        If user <> 2 Then cmdDisablePasswords.Enabled = False
+        If user <> P_USER.ADM Then cmdDisablePasswords.Enabled = False
     End Sub
 
     Private Sub cmdDisablePasswords_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDisablePasswords.Click
@@ -40,7 +40,7 @@ Public Class frmManagePasswords
     Private Sub cmdChangePass_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdChangePass.Click
         Dim val As Boolean = True
         Select Case user
-            Case Is = 1
+            Case Is = P_USER.ENG
                 If CheckPassword(txtOldPass.Text, GetSetting(app_name, "admin", "engineer")) Then
                     If txtNewPass.Text = txtNewPass2.Text Then
                         SaveSetting(app_name, "admin", "engineer", HashPassword(txtNewPass.Text))
@@ -53,7 +53,7 @@ Public Class frmManagePasswords
                     MessageBox.Show(msg(180), msg(179), Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
                     val = False
                 End If
-            Case Is = 2
+            Case Is = P_USER.ADM
                 If CheckPassword(txtOldPass.Text, GetSetting(app_name, "admin", "administrator")) Then
                     If txtNewPass.Text = txtNewPass2.Text Then
                         SaveSetting(app_name, "admin", "administrator", HashPassword(txtNewPass.Text))

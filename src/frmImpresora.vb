@@ -159,9 +159,6 @@ Friend Class frmImpresora
     End Sub
     Private Sub Report_Type_Detail(ByRef more_pages As Boolean)
         Dim yLength As Integer
-        Dim i_modo As Integer
-        Dim b_average As Boolean
-        Dim b_stretch As Boolean
         Dim offset_y As Integer = 25
         Dim miImage, picImp As Image
         Dim format As StringFormat
@@ -201,9 +198,6 @@ Friend Class frmImpresora
 
         ' Math.Abs keeps the bitmap height positive when the tables reach past the page bottom.
         miImage = New Bitmap(CInt(PrinterWidth * 0.9), CInt(Math.Abs(yLength) / 2.2))
-        i_modo = modo
-        b_average = Average
-        b_stretch = stretch
         Average = True
         todas_las_zonas = True
         format = New StringFormat
@@ -252,24 +246,19 @@ Friend Class frmImpresora
 
     Private Sub TablaValores()
         Dim a_cellswidth() As Integer
-        Dim offset_y, i_y As Integer
-        Dim pos_name As Integer
+        Dim offset_y As Integer
         Dim max_cellwidth As Integer
         Dim r As RectangleF
         Dim i As Integer
         Dim fntParam As Font
         Dim fntValue As Font
         Dim f As DataGridView
-        Dim param As String
         Dim pen As Pen
-        Dim format As StringFormat
 
         fntParam = New Font("Times", 8.25, FontStyle.Regular)
         fntValue = New Font("Times", 8.25, FontStyle.Bold)
         pen = New Pen(System.Drawing.Color.Black)
         offset_y = 14
-        format = New StringFormat
-        format.Alignment = StringAlignment.Far
         f = frmMain.DefInstance.grd
 
         currentY = offset_y
@@ -311,7 +300,6 @@ Friend Class frmImpresora
 
         currentY = currentY + offset_y
 
-        i_y = currentY + 1
         ' Only Y and the height of two lines matter here. X and Width are reset for every cell,
         ' and the text wraps inside them.
         r = New RectangleF(LeftCol1 + 0, currentY, IIf(print_temperature, max_cellwidth - 60.0!, max_cellwidth - 10.0!), offset_y * 2)
@@ -367,7 +355,7 @@ Friend Class frmImpresora
         Dim offset_y, pos_y As Integer
         Dim xWidth As Integer
 
-        Dim spring_offset, spring_slope, vmax, tmax, fmax, fmin, multi As String
+        Dim spring_offset, spring_slope, tmax, fmax, fmin, multi As String
         Dim format As StringFormat
         fntParam = New Font("Times", 8.25, FontStyle.Regular)
         fntValue = New Font("Times", 8.25, FontStyle.Bold)

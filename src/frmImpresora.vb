@@ -350,12 +350,12 @@ Friend Class frmImpresora
         Dim fntParam As Font
         Dim fntValue As Font
         Dim f As DataGridView
-        Dim param As String
+        Dim multi As String
         Dim pen As Pen
         Dim offset_y, pos_y As Integer
         Dim xWidth As Integer
 
-        Dim spring_offset, spring_slope, tmax, fmax, fmin, multi As String
+        Dim spring_offset, spring_slope, tmax, vmax, ften, fcom As String
         Dim format As StringFormat
         fntParam = New Font("Times", 8.25, FontStyle.Regular)
         fntValue = New Font("Times", 8.25, FontStyle.Bold)
@@ -408,17 +408,16 @@ Friend Class frmImpresora
         gr.DrawString("Offset", fntValue, Brushes.Black, LeftCol2, currentY, format)
         currentY = currentY + offset_y
 
-        ' The variable names do not match the columns. fmax holds vmax, fmin holds Ften and multi
-        ' holds Fcom, which match the headings Max speed, Recoil and Compression.
-        fmax = CStr(f.Rows(i).Cells("vmax").Value)
-        fmin = CStr(f.Rows(i).Cells("Ften").Value)
-        multi = CStr(f.Rows(i).Cells("Fcom").Value)
+        ' vmax, ften and fcom go under the headings Max speed, Recoil and Compression.
+        vmax = CStr(f.Rows(i).Cells("vmax").Value)
+        ften = CStr(f.Rows(i).Cells("Ften").Value)
+        fcom = CStr(f.Rows(i).Cells("Fcom").Value)
         tmax = CStr(f.Rows(i).Cells("tmax").Value)
         spring_offset = CStr(f.Rows(i).Cells("spring_offset").Value)
         spring_slope = CStr(f.Rows(i).Cells("spring_slope").Value)
 
 
-        param = CStr(f.Rows(i).Cells("multi").Value)
+        multi = CStr(f.Rows(i).Cells("multi").Value)
 
         ' The Spring column is drawn once, outside the loop: the offset value, then the Slope
         ' label, then the slope value.
@@ -429,22 +428,22 @@ Friend Class frmImpresora
         gr.DrawRectangle(pen, LeftCol2 - xWidth + 10, currentY + (2 * offset_y), xWidth - 10, offset_y)
         gr.DrawString(spring_slope, fntValue, Brushes.Black, LeftCol2, currentY + (offset_y * 2), format)
         ' Each cell holds a list separated by ";". One pass prints one entry per column. The
-        ' number of passes follows the multi column and stops once param contains no ";".
+        ' number of passes follows the multi column and stops once multi contains no ";".
         Do
-            gr.DrawString(parse(fmax, ";"), fntParam, Brushes.Black, LeftCol2 - (xWidth * 4), currentY, format)
+            gr.DrawString(parse(vmax, ";"), fntParam, Brushes.Black, LeftCol2 - (xWidth * 4), currentY, format)
             ' Text is right-aligned at LeftCol2 - k*xWidth, and its box spans from
             ' LeftCol2-(k+1)*xWidth+10 up to that edge. With xWidth 80 and k = 4, the box runs
             ' from LeftCol2-390 to LeftCol2-320.
             gr.DrawRectangle(pen, (LeftCol2 - (xWidth * 5)) + 10, currentY, xWidth - 10, offset_y)
-            gr.DrawString(parse(multi, ";"), fntParam, Brushes.Black, LeftCol2 - (xWidth * 3), currentY, format)
+            gr.DrawString(parse(fcom, ";"), fntParam, Brushes.Black, LeftCol2 - (xWidth * 3), currentY, format)
             gr.DrawRectangle(pen, LeftCol2 - (xWidth * 4) + 10, currentY, xWidth - 10, offset_y)
-            gr.DrawString(parse(fmin, ";"), fntParam, Brushes.Black, LeftCol2 - (xWidth * 2), currentY, format)
+            gr.DrawString(parse(ften, ";"), fntParam, Brushes.Black, LeftCol2 - (xWidth * 2), currentY, format)
             gr.DrawRectangle(pen, LeftCol2 - (xWidth * 3) + 10, currentY, xWidth - 10, offset_y)
             gr.DrawString(parse(tmax, ";"), fntParam, Brushes.Black, LeftCol2 - xWidth, currentY, format)
             gr.DrawRectangle(pen, LeftCol2 - (xWidth * 2) + 10, currentY, xWidth - 10, offset_y)
-            parse(param, ";")
+            parse(multi, ";")
             currentY = currentY + offset_y
-        Loop Until InStr(param, ";") = 0
+        Loop Until InStr(multi, ";") = 0
         currentY = currentY + offset_y
 
         ' assure correct position

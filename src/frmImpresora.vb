@@ -552,15 +552,15 @@ Friend Class frmImpresora
 
     End Sub
 
-    Dim k As Boolean
+    Dim docAttached As Boolean
 
 
     Private Sub frmImpresora_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated, MyBase.Shown
         ' The document is attached only on the first activation, or on showing, since without a
         ' window manager no Activated is raised. Attaching it builds the preview, and the factor 1
         ' call just fills in the zoom label.
-        If k Then Exit Sub
-        k = True
+        If docAttached Then Exit Sub
+        docAttached = True
         ppv.Document = doc
         ActualizaZoom(1.0!)
     End Sub

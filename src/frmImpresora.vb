@@ -252,14 +252,14 @@ Friend Class frmImpresora
         Dim i As Integer
         Dim fntParam As Font
         Dim fntValue As Font
-        Dim f As DataGridView
+        Dim grd As DataGridView
         Dim pen As Pen
 
         fntParam = New Font("Times", 8.25, FontStyle.Regular)
         fntValue = New Font("Times", 8.25, FontStyle.Bold)
         pen = New Pen(System.Drawing.Color.Black)
         offset_y = 14
-        f = frmMain.DefInstance.grd
+        grd = frmMain.DefInstance.grd
 
         currentY = offset_y
         gr.DrawString(msg(37), fntValue, Brushes.Black, LeftCol2, currentY)
@@ -304,9 +304,9 @@ Friend Class frmImpresora
         ' and the text wraps inside them.
         r = New RectangleF(LeftCol1 + 0, currentY, IIf(print_temperature, max_cellwidth - 60.0!, max_cellwidth - 10.0!), offset_y * 2)
 
-        For i = 0 To f.RowCount - 1
+        For i = 0 To grd.RowCount - 1
             gr.DrawLine(pen, a_cellswidth(0) - 5, currentY, a_cellswidth(6), currentY)
-            With f.Rows.Item(i)
+            With grd.Rows.Item(i)
                 r.X = a_cellswidth(0)
                 r.Width = a_cellswidth(1) - 10 - a_cellswidth(0)
                 gr.DrawString(CStr(.Cells("name").Value), fntParam, Brushes.Black, r)
@@ -349,7 +349,7 @@ Friend Class frmImpresora
     Private Sub TablaValores_Detail(ByVal i As Integer)
         Dim fntParam As Font
         Dim fntValue As Font
-        Dim f As DataGridView
+        Dim grd As DataGridView
         Dim multi As String
         Dim pen As Pen
         Dim offset_y, pos_y As Integer
@@ -365,11 +365,11 @@ Friend Class frmImpresora
         xWidth = 80
 
         format.Alignment = StringAlignment.Far
-        f = frmMain.DefInstance.grd
+        grd = frmMain.DefInstance.grd
 
 
         ' With an empty grid nothing is drawn, and currentY keeps its previous value.
-        If f.RowCount < 1 Then Exit Sub
+        If grd.RowCount < 1 Then Exit Sub
 
 
         currentY = offset_y
@@ -385,13 +385,13 @@ Friend Class frmImpresora
         gr.DrawString("TEST DATA", fntValue, Brushes.Black, LeftCol1 + 0, currentY)
         currentY += 1.5 * offset_y
         gr.DrawString("Name", fntValue, Brushes.Black, LeftCol1 + 0, currentY)
-        gr.DrawString(CStr(f.Rows(i).Cells("name").Value), fntParam, Brushes.Black, LeftCol1 + xWidth, currentY)
+        gr.DrawString(CStr(grd.Rows(i).Cells("name").Value), fntParam, Brushes.Black, LeftCol1 + xWidth, currentY)
         currentY = currentY + offset_y
         gr.DrawString("Date", fntValue, Brushes.Black, LeftCol1 + 0, currentY)
-        gr.DrawString(CStr(f.Rows(i).Cells("date").Value), fntParam, Brushes.Black, LeftCol1 + xWidth, currentY)
+        gr.DrawString(CStr(grd.Rows(i).Cells("date").Value), fntParam, Brushes.Black, LeftCol1 + xWidth, currentY)
         currentY = currentY + offset_y
         gr.DrawString("Notes", fntValue, Brushes.Black, LeftCol1 + 0, currentY)
-        gr.DrawString(CStr(f.Rows(i).Cells("coment").Value), fntParam, Brushes.Black, LeftCol1 + xWidth, currentY)
+        gr.DrawString(CStr(grd.Rows(i).Cells("coment").Value), fntParam, Brushes.Black, LeftCol1 + xWidth, currentY)
         currentY = currentY + offset_y
 
         pos_y = currentY
@@ -409,15 +409,15 @@ Friend Class frmImpresora
         currentY = currentY + offset_y
 
         ' vmax, ften and fcom go under the headings Max speed, Recoil and Compression.
-        vmax = CStr(f.Rows(i).Cells("vmax").Value)
-        ften = CStr(f.Rows(i).Cells("Ften").Value)
-        fcom = CStr(f.Rows(i).Cells("Fcom").Value)
-        tmax = CStr(f.Rows(i).Cells("tmax").Value)
-        spring_offset = CStr(f.Rows(i).Cells("spring_offset").Value)
-        spring_slope = CStr(f.Rows(i).Cells("spring_slope").Value)
+        vmax = CStr(grd.Rows(i).Cells("vmax").Value)
+        ften = CStr(grd.Rows(i).Cells("Ften").Value)
+        fcom = CStr(grd.Rows(i).Cells("Fcom").Value)
+        tmax = CStr(grd.Rows(i).Cells("tmax").Value)
+        spring_offset = CStr(grd.Rows(i).Cells("spring_offset").Value)
+        spring_slope = CStr(grd.Rows(i).Cells("spring_slope").Value)
 
 
-        multi = CStr(f.Rows(i).Cells("multi").Value)
+        multi = CStr(grd.Rows(i).Cells("multi").Value)
 
         ' The Spring column is drawn once, outside the loop: the offset value, then the Slope
         ' label, then the slope value.

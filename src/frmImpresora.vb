@@ -245,7 +245,7 @@ Friend Class frmImpresora
     End Sub
 
     Private Sub TablaValores()
-        Dim a_cellswidth() As Integer
+        Dim a_cellsleft() As Integer
         Dim offset_y As Integer
         Dim max_cellwidth As Integer
         Dim r As RectangleF
@@ -271,32 +271,32 @@ Friend Class frmImpresora
 
 
         max_cellwidth = 240
-        ReDim a_cellswidth(10)
+        ReDim a_cellsleft(10)
 
         If apaisado Then
             max_cellwidth = 230
         Else
             max_cellwidth = 145
         End If
-        a_cellswidth(0) = LeftCol1
+        a_cellsleft(0) = LeftCol1
         ' These are the column left edges. With LeftCol1 26 in portrait (145 wide) and temperature
         ' on, they are 26, 171, 221, 366, 511, 656 and 776. With temperature off, the TEMP column
         ' has zero width.
-        a_cellswidth(1) = a_cellswidth(0) + max_cellwidth
-        a_cellswidth(2) = a_cellswidth(1) + IIf(print_temperature, 50, 0)
-        a_cellswidth(3) = a_cellswidth(2) + max_cellwidth
-        a_cellswidth(4) = a_cellswidth(3) + max_cellwidth
-        a_cellswidth(5) = a_cellswidth(4) + max_cellwidth
-        a_cellswidth(6) = a_cellswidth(5) + 120
+        a_cellsleft(1) = a_cellsleft(0) + max_cellwidth
+        a_cellsleft(2) = a_cellsleft(1) + IIf(print_temperature, 50, 0)
+        a_cellsleft(3) = a_cellsleft(2) + max_cellwidth
+        a_cellsleft(4) = a_cellsleft(3) + max_cellwidth
+        a_cellsleft(5) = a_cellsleft(4) + max_cellwidth
+        a_cellsleft(6) = a_cellsleft(5) + 120
 
-        gr.DrawString("Test", fntValue, Brushes.Black, a_cellswidth(0), currentY)
+        gr.DrawString("Test", fntValue, Brushes.Black, a_cellsleft(0), currentY)
         If print_temperature Then
-            gr.DrawString("TEMP", fntValue, Brushes.Black, a_cellswidth(1), currentY)
+            gr.DrawString("TEMP", fntValue, Brushes.Black, a_cellsleft(1), currentY)
         End If
-        gr.DrawString("TEN", fntValue, Brushes.Black, a_cellswidth(2), currentY)
-        gr.DrawString("COMP", fntValue, Brushes.Black, a_cellswidth(3), currentY)
-        gr.DrawString("VMAX", fntValue, Brushes.Black, a_cellswidth(4), currentY)
-        gr.DrawString("DATE", fntValue, Brushes.Black, a_cellswidth(5), currentY)
+        gr.DrawString("TEN", fntValue, Brushes.Black, a_cellsleft(2), currentY)
+        gr.DrawString("COMP", fntValue, Brushes.Black, a_cellsleft(3), currentY)
+        gr.DrawString("VMAX", fntValue, Brushes.Black, a_cellsleft(4), currentY)
+        gr.DrawString("DATE", fntValue, Brushes.Black, a_cellsleft(5), currentY)
 
         currentY = currentY + offset_y
 
@@ -305,27 +305,27 @@ Friend Class frmImpresora
         r = New RectangleF(LeftCol1 + 0, currentY, IIf(print_temperature, max_cellwidth - 60.0!, max_cellwidth - 10.0!), offset_y * 2)
 
         For i = 0 To grd.RowCount - 1
-            gr.DrawLine(pen, a_cellswidth(0) - 5, currentY, a_cellswidth(6), currentY)
+            gr.DrawLine(pen, a_cellsleft(0) - 5, currentY, a_cellsleft(6), currentY)
             With grd.Rows.Item(i)
-                r.X = a_cellswidth(0)
-                r.Width = a_cellswidth(1) - 10 - a_cellswidth(0)
+                r.X = a_cellsleft(0)
+                r.Width = a_cellsleft(1) - 10 - a_cellsleft(0)
                 gr.DrawString(CStr(.Cells("name").Value), fntParam, Brushes.Black, r)
                 If print_temperature Then
-                    r.X = a_cellswidth(1)
-                    r.Width = a_cellswidth(2) - 10 - a_cellswidth(1)
+                    r.X = a_cellsleft(1)
+                    r.Width = a_cellsleft(2) - 10 - a_cellsleft(1)
                     gr.DrawString(CStr(.Cells("Tmax").Value), fntParam, Brushes.Black, r)
                 End If
-                r.X = a_cellswidth(2)
-                r.Width = a_cellswidth(3) - 10 - a_cellswidth(2)
+                r.X = a_cellsleft(2)
+                r.Width = a_cellsleft(3) - 10 - a_cellsleft(2)
                 gr.DrawString(CStr(.Cells("Ften").Value), fntParam, Brushes.Black, r)
-                r.X = a_cellswidth(3)
-                r.Width = a_cellswidth(4) - 10 - a_cellswidth(3)
+                r.X = a_cellsleft(3)
+                r.Width = a_cellsleft(4) - 10 - a_cellsleft(3)
                 gr.DrawString(CStr(.Cells("Fcom").Value), fntParam, Brushes.Black, r)
-                r.X = a_cellswidth(4)
-                r.Width = a_cellswidth(5) - 10 - a_cellswidth(4)
+                r.X = a_cellsleft(4)
+                r.Width = a_cellsleft(5) - 10 - a_cellsleft(4)
                 gr.DrawString(CStr(.Cells("Vmax").Value), fntParam, Brushes.Black, r)
-                r.X = a_cellswidth(5)
-                r.Width = a_cellswidth(6) - 10 - a_cellswidth(5)
+                r.X = a_cellsleft(5)
+                r.Width = a_cellsleft(6) - 10 - a_cellsleft(5)
                 gr.DrawString(CStr(.Cells("date").Value), fntParam, Brushes.Black, r)
 
                 ' Each row takes two lines so that long names can wrap.
@@ -333,16 +333,16 @@ Friend Class frmImpresora
                 currentY = currentY + (offset_y * 2)
             End With
         Next i
-        gr.DrawLine(pen, a_cellswidth(0) - 5, currentY, a_cellswidth(6), currentY)
+        gr.DrawLine(pen, a_cellsleft(0) - 5, currentY, a_cellsleft(6), currentY)
 
         If print_temperature Then
             ' Vertical rules start at the header row and sit 5 units left of each column's text.
-            gr.DrawLine(pen, a_cellswidth(1) - 5, POS_TABLAS, a_cellswidth(1) - 5, currentY)
+            gr.DrawLine(pen, a_cellsleft(1) - 5, POS_TABLAS, a_cellsleft(1) - 5, currentY)
         End If
-        gr.DrawLine(pen, a_cellswidth(2) - 5, POS_TABLAS, a_cellswidth(2) - 5, currentY)
-        gr.DrawLine(pen, a_cellswidth(3) - 5, POS_TABLAS, a_cellswidth(3) - 5, currentY)
-        gr.DrawLine(pen, a_cellswidth(4) - 5, POS_TABLAS, a_cellswidth(4) - 5, currentY)
-        gr.DrawLine(pen, a_cellswidth(5) - 5, POS_TABLAS, a_cellswidth(5) - 5, currentY)
+        gr.DrawLine(pen, a_cellsleft(2) - 5, POS_TABLAS, a_cellsleft(2) - 5, currentY)
+        gr.DrawLine(pen, a_cellsleft(3) - 5, POS_TABLAS, a_cellsleft(3) - 5, currentY)
+        gr.DrawLine(pen, a_cellsleft(4) - 5, POS_TABLAS, a_cellsleft(4) - 5, currentY)
+        gr.DrawLine(pen, a_cellsleft(5) - 5, POS_TABLAS, a_cellsleft(5) - 5, currentY)
         currentY = currentY + offset_y
 
     End Sub

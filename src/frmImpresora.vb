@@ -208,9 +208,9 @@ Friend Class frmImpresora
         gr.DrawString("Force vs Displacement", fnt, Brushes.Black, LeftCol1 + miImage.Width, currentY, format)
         currentY += offset_y
 
-        ' 0 selects force versus displacement and 2 selects force versus speed, matching the
-        ' headings. modo must be set before both DrawAll calls.
-        modo = 0
+        ' mode.FP selects force versus displacement and mode.FV selects force versus speed,
+        ' matching the headings. modo must be set before both DrawAll calls.
+        modo = mode.FP
         Call frmMain.DefInstance.DrawAll(Nothing, False, test)
         Call frmMain.DefInstance.DrawAll(miImage, True, test)
         gr.DrawImage(miImage, LeftCol1, currentY)
@@ -226,7 +226,7 @@ Friend Class frmImpresora
         currentY += offset_y
         miImage.Dispose()
         miImage = New Bitmap(CInt(PrinterWidth * 0.9), CInt(Math.Abs(yLength) / 2.2))
-        modo = 2
+        modo = mode.FV
         Call frmMain.DefInstance.DrawAll(Nothing, False, test)
         Call frmMain.DefInstance.DrawAll(miImage, True, test)
         gr.DrawImage(miImage, LeftCol1, currentY)

@@ -159,9 +159,6 @@ Friend Class frmImpresora
     End Sub
     Private Sub Report_Type_Detail(ByRef more_pages As Boolean)
         Dim yLength As Integer
-        Dim i_modo As Integer
-        Dim b_average As Boolean
-        Dim b_stretch As Boolean
         Dim offset_y As Integer = 25
         Dim miImage, picImp As Image
         Dim format As StringFormat
@@ -201,9 +198,6 @@ Friend Class frmImpresora
 
         ' Math.Abs keeps the bitmap height positive when the tables reach past the page bottom.
         miImage = New Bitmap(CInt(PrinterWidth * 0.9), CInt(Math.Abs(yLength) / 2.2))
-        i_modo = modo
-        b_average = Average
-        b_stretch = stretch
         Average = True
         todas_las_zonas = True
         format = New StringFormat
@@ -214,9 +208,9 @@ Friend Class frmImpresora
         gr.DrawString("Force vs Displacement", fnt, Brushes.Black, LeftCol1 + miImage.Width, currentY, format)
         currentY += offset_y
 
-        ' 0 selects force versus displacement and 2 selects force versus speed, matching the
-        ' headings. modo must be set before both DrawAll calls.
-        modo = 0
+        ' mode.FP selects force versus displacement and mode.FV selects force versus speed,
+        ' matching the headings. modo must be set before both DrawAll calls.
+        modo = mode.FP
         Call frmMain.DefInstance.DrawAll(Nothing, False, test)
         Call frmMain.DefInstance.DrawAll(miImage, True, test)
         gr.DrawImage(miImage, LeftCol1, currentY)
@@ -232,7 +226,7 @@ Friend Class frmImpresora
         currentY += offset_y
         miImage.Dispose()
         miImage = New Bitmap(CInt(PrinterWidth * 0.9), CInt(Math.Abs(yLength) / 2.2))
-        modo = 2
+        modo = mode.FV
         Call frmMain.DefInstance.DrawAll(Nothing, False, test)
         Call frmMain.DefInstance.DrawAll(miImage, True, test)
         gr.DrawImage(miImage, LeftCol1, currentY)
@@ -251,26 +245,21 @@ Friend Class frmImpresora
     End Sub
 
     Private Sub TablaValores()
-        Dim a_cellswidth() As Integer
-        Dim offset_y, i_y As Integer
-        Dim pos_name As Integer
+        Dim a_cellsleft() As Integer
+        Dim offset_y As Integer
         Dim max_cellwidth As Integer
         Dim r As RectangleF
         Dim i As Integer
         Dim fntParam As Font
         Dim fntValue As Font
-        Dim f As DataGridView
-        Dim param As String
+        Dim grd As DataGridView
         Dim pen As Pen
-        Dim format As StringFormat
 
         fntParam = New Font("Times", 8.25, FontStyle.Regular)
         fntValue = New Font("Times", 8.25, FontStyle.Bold)
         pen = New Pen(System.Drawing.Color.Black)
         offset_y = 14
-        format = New StringFormat
-        format.Alignment = StringAlignment.Far
-        f = frmMain.DefInstance.grd
+        grd = frmMain.DefInstance.grd
 
         currentY = offset_y
         gr.DrawString(msg(37), fntValue, Brushes.Black, LeftCol2, currentY)
@@ -282,62 +271,61 @@ Friend Class frmImpresora
 
 
         max_cellwidth = 240
-        ReDim a_cellswidth(10)
+        ReDim a_cellsleft(10)
 
         If apaisado Then
             max_cellwidth = 230
         Else
             max_cellwidth = 145
         End If
-        a_cellswidth(0) = LeftCol1
+        a_cellsleft(0) = LeftCol1
         ' These are the column left edges. With LeftCol1 26 in portrait (145 wide) and temperature
         ' on, they are 26, 171, 221, 366, 511, 656 and 776. With temperature off, the TEMP column
         ' has zero width.
-        a_cellswidth(1) = a_cellswidth(0) + max_cellwidth
-        a_cellswidth(2) = a_cellswidth(1) + IIf(print_temperature, 50, 0)
-        a_cellswidth(3) = a_cellswidth(2) + max_cellwidth
-        a_cellswidth(4) = a_cellswidth(3) + max_cellwidth
-        a_cellswidth(5) = a_cellswidth(4) + max_cellwidth
-        a_cellswidth(6) = a_cellswidth(5) + 120
+        a_cellsleft(1) = a_cellsleft(0) + max_cellwidth
+        a_cellsleft(2) = a_cellsleft(1) + IIf(print_temperature, 50, 0)
+        a_cellsleft(3) = a_cellsleft(2) + max_cellwidth
+        a_cellsleft(4) = a_cellsleft(3) + max_cellwidth
+        a_cellsleft(5) = a_cellsleft(4) + max_cellwidth
+        a_cellsleft(6) = a_cellsleft(5) + 120
 
-        gr.DrawString("Test", fntValue, Brushes.Black, a_cellswidth(0), currentY)
+        gr.DrawString("Test", fntValue, Brushes.Black, a_cellsleft(0), currentY)
         If print_temperature Then
-            gr.DrawString("TEMP", fntValue, Brushes.Black, a_cellswidth(1), currentY)
+            gr.DrawString("TEMP", fntValue, Brushes.Black, a_cellsleft(1), currentY)
         End If
-        gr.DrawString("TEN", fntValue, Brushes.Black, a_cellswidth(2), currentY)
-        gr.DrawString("COMP", fntValue, Brushes.Black, a_cellswidth(3), currentY)
-        gr.DrawString("VMAX", fntValue, Brushes.Black, a_cellswidth(4), currentY)
-        gr.DrawString("DATE", fntValue, Brushes.Black, a_cellswidth(5), currentY)
+        gr.DrawString("TEN", fntValue, Brushes.Black, a_cellsleft(2), currentY)
+        gr.DrawString("COMP", fntValue, Brushes.Black, a_cellsleft(3), currentY)
+        gr.DrawString("VMAX", fntValue, Brushes.Black, a_cellsleft(4), currentY)
+        gr.DrawString("DATE", fntValue, Brushes.Black, a_cellsleft(5), currentY)
 
         currentY = currentY + offset_y
 
-        i_y = currentY + 1
         ' Only Y and the height of two lines matter here. X and Width are reset for every cell,
         ' and the text wraps inside them.
         r = New RectangleF(LeftCol1 + 0, currentY, IIf(print_temperature, max_cellwidth - 60.0!, max_cellwidth - 10.0!), offset_y * 2)
 
-        For i = 0 To f.RowCount - 1
-            gr.DrawLine(pen, a_cellswidth(0) - 5, currentY, a_cellswidth(6), currentY)
-            With f.Rows.Item(i)
-                r.X = a_cellswidth(0)
-                r.Width = a_cellswidth(1) - 10 - a_cellswidth(0)
+        For i = 0 To grd.RowCount - 1
+            gr.DrawLine(pen, a_cellsleft(0) - 5, currentY, a_cellsleft(6), currentY)
+            With grd.Rows.Item(i)
+                r.X = a_cellsleft(0)
+                r.Width = a_cellsleft(1) - 10 - a_cellsleft(0)
                 gr.DrawString(CStr(.Cells("name").Value), fntParam, Brushes.Black, r)
                 If print_temperature Then
-                    r.X = a_cellswidth(1)
-                    r.Width = a_cellswidth(2) - 10 - a_cellswidth(1)
+                    r.X = a_cellsleft(1)
+                    r.Width = a_cellsleft(2) - 10 - a_cellsleft(1)
                     gr.DrawString(CStr(.Cells("Tmax").Value), fntParam, Brushes.Black, r)
                 End If
-                r.X = a_cellswidth(2)
-                r.Width = a_cellswidth(3) - 10 - a_cellswidth(2)
+                r.X = a_cellsleft(2)
+                r.Width = a_cellsleft(3) - 10 - a_cellsleft(2)
                 gr.DrawString(CStr(.Cells("Ften").Value), fntParam, Brushes.Black, r)
-                r.X = a_cellswidth(3)
-                r.Width = a_cellswidth(4) - 10 - a_cellswidth(3)
+                r.X = a_cellsleft(3)
+                r.Width = a_cellsleft(4) - 10 - a_cellsleft(3)
                 gr.DrawString(CStr(.Cells("Fcom").Value), fntParam, Brushes.Black, r)
-                r.X = a_cellswidth(4)
-                r.Width = a_cellswidth(5) - 10 - a_cellswidth(4)
+                r.X = a_cellsleft(4)
+                r.Width = a_cellsleft(5) - 10 - a_cellsleft(4)
                 gr.DrawString(CStr(.Cells("Vmax").Value), fntParam, Brushes.Black, r)
-                r.X = a_cellswidth(5)
-                r.Width = a_cellswidth(6) - 10 - a_cellswidth(5)
+                r.X = a_cellsleft(5)
+                r.Width = a_cellsleft(6) - 10 - a_cellsleft(5)
                 gr.DrawString(CStr(.Cells("date").Value), fntParam, Brushes.Black, r)
 
                 ' Each row takes two lines so that long names can wrap.
@@ -345,29 +333,29 @@ Friend Class frmImpresora
                 currentY = currentY + (offset_y * 2)
             End With
         Next i
-        gr.DrawLine(pen, a_cellswidth(0) - 5, currentY, a_cellswidth(6), currentY)
+        gr.DrawLine(pen, a_cellsleft(0) - 5, currentY, a_cellsleft(6), currentY)
 
         If print_temperature Then
             ' Vertical rules start at the header row and sit 5 units left of each column's text.
-            gr.DrawLine(pen, a_cellswidth(1) - 5, POS_TABLAS, a_cellswidth(1) - 5, currentY)
+            gr.DrawLine(pen, a_cellsleft(1) - 5, POS_TABLAS, a_cellsleft(1) - 5, currentY)
         End If
-        gr.DrawLine(pen, a_cellswidth(2) - 5, POS_TABLAS, a_cellswidth(2) - 5, currentY)
-        gr.DrawLine(pen, a_cellswidth(3) - 5, POS_TABLAS, a_cellswidth(3) - 5, currentY)
-        gr.DrawLine(pen, a_cellswidth(4) - 5, POS_TABLAS, a_cellswidth(4) - 5, currentY)
-        gr.DrawLine(pen, a_cellswidth(5) - 5, POS_TABLAS, a_cellswidth(5) - 5, currentY)
+        gr.DrawLine(pen, a_cellsleft(2) - 5, POS_TABLAS, a_cellsleft(2) - 5, currentY)
+        gr.DrawLine(pen, a_cellsleft(3) - 5, POS_TABLAS, a_cellsleft(3) - 5, currentY)
+        gr.DrawLine(pen, a_cellsleft(4) - 5, POS_TABLAS, a_cellsleft(4) - 5, currentY)
+        gr.DrawLine(pen, a_cellsleft(5) - 5, POS_TABLAS, a_cellsleft(5) - 5, currentY)
         currentY = currentY + offset_y
 
     End Sub
     Private Sub TablaValores_Detail(ByVal i As Integer)
         Dim fntParam As Font
         Dim fntValue As Font
-        Dim f As DataGridView
-        Dim param As String
+        Dim grd As DataGridView
+        Dim multi As String
         Dim pen As Pen
         Dim offset_y, pos_y As Integer
         Dim xWidth As Integer
 
-        Dim spring_offset, spring_slope, vmax, tmax, fmax, fmin, multi As String
+        Dim spring_offset, spring_slope, tmax, vmax, ften, fcom As String
         Dim format As StringFormat
         fntParam = New Font("Times", 8.25, FontStyle.Regular)
         fntValue = New Font("Times", 8.25, FontStyle.Bold)
@@ -377,11 +365,11 @@ Friend Class frmImpresora
         xWidth = 80
 
         format.Alignment = StringAlignment.Far
-        f = frmMain.DefInstance.grd
+        grd = frmMain.DefInstance.grd
 
 
         ' With an empty grid nothing is drawn, and currentY keeps its previous value.
-        If f.RowCount < 1 Then Exit Sub
+        If grd.RowCount < 1 Then Exit Sub
 
 
         currentY = offset_y
@@ -397,13 +385,13 @@ Friend Class frmImpresora
         gr.DrawString("TEST DATA", fntValue, Brushes.Black, LeftCol1 + 0, currentY)
         currentY += 1.5 * offset_y
         gr.DrawString("Name", fntValue, Brushes.Black, LeftCol1 + 0, currentY)
-        gr.DrawString(CStr(f.Rows(i).Cells("name").Value), fntParam, Brushes.Black, LeftCol1 + xWidth, currentY)
+        gr.DrawString(CStr(grd.Rows(i).Cells("name").Value), fntParam, Brushes.Black, LeftCol1 + xWidth, currentY)
         currentY = currentY + offset_y
         gr.DrawString("Date", fntValue, Brushes.Black, LeftCol1 + 0, currentY)
-        gr.DrawString(CStr(f.Rows(i).Cells("date").Value), fntParam, Brushes.Black, LeftCol1 + xWidth, currentY)
+        gr.DrawString(CStr(grd.Rows(i).Cells("date").Value), fntParam, Brushes.Black, LeftCol1 + xWidth, currentY)
         currentY = currentY + offset_y
         gr.DrawString("Notes", fntValue, Brushes.Black, LeftCol1 + 0, currentY)
-        gr.DrawString(CStr(f.Rows(i).Cells("coment").Value), fntParam, Brushes.Black, LeftCol1 + xWidth, currentY)
+        gr.DrawString(CStr(grd.Rows(i).Cells("coment").Value), fntParam, Brushes.Black, LeftCol1 + xWidth, currentY)
         currentY = currentY + offset_y
 
         pos_y = currentY
@@ -420,17 +408,16 @@ Friend Class frmImpresora
         gr.DrawString("Offset", fntValue, Brushes.Black, LeftCol2, currentY, format)
         currentY = currentY + offset_y
 
-        ' The variable names do not match the columns. fmax holds vmax, fmin holds Ften and multi
-        ' holds Fcom, which match the headings Max speed, Recoil and Compression.
-        fmax = CStr(f.Rows(i).Cells("vmax").Value)
-        fmin = CStr(f.Rows(i).Cells("Ften").Value)
-        multi = CStr(f.Rows(i).Cells("Fcom").Value)
-        tmax = CStr(f.Rows(i).Cells("tmax").Value)
-        spring_offset = CStr(f.Rows(i).Cells("spring_offset").Value)
-        spring_slope = CStr(f.Rows(i).Cells("spring_slope").Value)
+        ' vmax, ften and fcom go under the headings Max speed, Recoil and Compression.
+        vmax = CStr(grd.Rows(i).Cells("vmax").Value)
+        ften = CStr(grd.Rows(i).Cells("Ften").Value)
+        fcom = CStr(grd.Rows(i).Cells("Fcom").Value)
+        tmax = CStr(grd.Rows(i).Cells("tmax").Value)
+        spring_offset = CStr(grd.Rows(i).Cells("spring_offset").Value)
+        spring_slope = CStr(grd.Rows(i).Cells("spring_slope").Value)
 
 
-        param = CStr(f.Rows(i).Cells("multi").Value)
+        multi = CStr(grd.Rows(i).Cells("multi").Value)
 
         ' The Spring column is drawn once, outside the loop: the offset value, then the Slope
         ' label, then the slope value.
@@ -441,22 +428,22 @@ Friend Class frmImpresora
         gr.DrawRectangle(pen, LeftCol2 - xWidth + 10, currentY + (2 * offset_y), xWidth - 10, offset_y)
         gr.DrawString(spring_slope, fntValue, Brushes.Black, LeftCol2, currentY + (offset_y * 2), format)
         ' Each cell holds a list separated by ";". One pass prints one entry per column. The
-        ' number of passes follows the multi column and stops once param contains no ";".
+        ' number of passes follows the multi column and stops once multi contains no ";".
         Do
-            gr.DrawString(parse(fmax, ";"), fntParam, Brushes.Black, LeftCol2 - (xWidth * 4), currentY, format)
+            gr.DrawString(parse(vmax, ";"), fntParam, Brushes.Black, LeftCol2 - (xWidth * 4), currentY, format)
             ' Text is right-aligned at LeftCol2 - k*xWidth, and its box spans from
             ' LeftCol2-(k+1)*xWidth+10 up to that edge. With xWidth 80 and k = 4, the box runs
             ' from LeftCol2-390 to LeftCol2-320.
             gr.DrawRectangle(pen, (LeftCol2 - (xWidth * 5)) + 10, currentY, xWidth - 10, offset_y)
-            gr.DrawString(parse(multi, ";"), fntParam, Brushes.Black, LeftCol2 - (xWidth * 3), currentY, format)
+            gr.DrawString(parse(fcom, ";"), fntParam, Brushes.Black, LeftCol2 - (xWidth * 3), currentY, format)
             gr.DrawRectangle(pen, LeftCol2 - (xWidth * 4) + 10, currentY, xWidth - 10, offset_y)
-            gr.DrawString(parse(fmin, ";"), fntParam, Brushes.Black, LeftCol2 - (xWidth * 2), currentY, format)
+            gr.DrawString(parse(ften, ";"), fntParam, Brushes.Black, LeftCol2 - (xWidth * 2), currentY, format)
             gr.DrawRectangle(pen, LeftCol2 - (xWidth * 3) + 10, currentY, xWidth - 10, offset_y)
             gr.DrawString(parse(tmax, ";"), fntParam, Brushes.Black, LeftCol2 - xWidth, currentY, format)
             gr.DrawRectangle(pen, LeftCol2 - (xWidth * 2) + 10, currentY, xWidth - 10, offset_y)
-            parse(param, ";")
+            parse(multi, ";")
             currentY = currentY + offset_y
-        Loop Until InStr(param, ";") = 0
+        Loop Until InStr(multi, ";") = 0
         currentY = currentY + offset_y
 
         ' assure correct position
@@ -565,15 +552,15 @@ Friend Class frmImpresora
 
     End Sub
 
-    Dim k As Boolean
+    Dim docAttached As Boolean
 
 
     Private Sub frmImpresora_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated, MyBase.Shown
         ' The document is attached only on the first activation, or on showing, since without a
         ' window manager no Activated is raised. Attaching it builds the preview, and the factor 1
         ' call just fills in the zoom label.
-        If k Then Exit Sub
-        k = True
+        If docAttached Then Exit Sub
+        docAttached = True
         ppv.Document = doc
         ActualizaZoom(1.0!)
     End Sub

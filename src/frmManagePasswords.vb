@@ -22,7 +22,7 @@ Public Class frmManagePasswords
     Private Sub frmManagePasswords_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ChangeLanguage(Me)
         Me.lblUserLogged.Text &= " " & user_s(user)
-        If user <> 2 Then cmdDisablePasswords.Enabled = False
+        If user <> P_USER.ADM Then cmdDisablePasswords.Enabled = False
     End Sub
 
     Private Sub cmdDisablePasswords_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDisablePasswords.Click
@@ -31,7 +31,7 @@ Public Class frmManagePasswords
         If retval = Windows.Forms.DialogResult.Yes Then
             MessageBox.Show(Regex.Unescape(msg(194)), msg(193), _
                                            MessageBoxButtons.OK, MessageBoxIcon.Information)
-            SaveSetting("ShockAnalyzer20", "admin", "password_enabled", "0")
+            SaveSetting(app_name, "admin", "password_enabled", "0")
             passEnabled = False
             Me.Close()
         End If
@@ -40,10 +40,10 @@ Public Class frmManagePasswords
     Private Sub cmdChangePass_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdChangePass.Click
         Dim val As Boolean = True
         Select Case user
-            Case Is = 1
-                If CheckPassword(txtOldPass.Text, GetSetting("ShockAnalyzer20", "admin", "engineer")) Then
+            Case Is = P_USER.ENG
+                If CheckPassword(txtOldPass.Text, GetSetting(app_name, "admin", "engineer")) Then
                     If txtNewPass.Text = txtNewPass2.Text Then
-                        SaveSetting("ShockAnalyzer20", "admin", "engineer", HashPassword(txtNewPass.Text))
+                        SaveSetting(app_name, "admin", "engineer", HashPassword(txtNewPass.Text))
                         MessageBox.Show(msg(195), msg(191))
                     Else
                         MessageBox.Show(msg(197), msg(179), MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -53,10 +53,10 @@ Public Class frmManagePasswords
                     MessageBox.Show(msg(180), msg(179), Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
                     val = False
                 End If
-            Case Is = 2
-                If CheckPassword(txtOldPass.Text, GetSetting("ShockAnalyzer20", "admin", "administrator")) Then
+            Case Is = P_USER.ADM
+                If CheckPassword(txtOldPass.Text, GetSetting(app_name, "admin", "administrator")) Then
                     If txtNewPass.Text = txtNewPass2.Text Then
-                        SaveSetting("ShockAnalyzer20", "admin", "administrator", HashPassword(txtNewPass.Text))
+                        SaveSetting(app_name, "admin", "administrator", HashPassword(txtNewPass.Text))
                         MessageBox.Show(msg(195), msg(191))
                     Else
                         MessageBox.Show(msg(197), msg(179), MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -88,7 +88,7 @@ Friend Class frmData
 		Me.Left = 0
 		tmrRPM.Enabled = True
 		
-		test_seq = GetSetting("ShockAnalyzer20", "profiles", "test_seq", "")
+		test_seq = GetSetting(app_name, "profiles", "test_seq", "")
 		LoadTestSeq()
 		
 		Me.Left = (Screen.PrimaryScreen.Bounds.Width - Me.Width) / 2
@@ -97,7 +97,7 @@ Friend Class frmData
         cargando = True
         ' cargando makes the CheckedChanged handler's SaveFeatures exit early. Without it,
         ' SaveFeatures would delete the stored features section while the grid is still empty.
-        chkGenerateFilename.Checked = GetSetting("ShockAnalyzer20", "features", "generate_filename", 1)
+        chkGenerateFilename.Checked = GetSetting(app_name, "features", "generate_filename", 1)
         cargando = False
 		
 		LoadProfiles()
@@ -116,7 +116,7 @@ Friend Class frmData
 		
 		grdFeatures.Rows.Clear()
 		Do 
-			tmp = GetSetting("ShockAnalyzer20", "features", "feature" & cont, "")
+			tmp = GetSetting(app_name, "features", "feature" & cont, "")
 			If tmp <> "" Then
 				item1 = parse(tmp, "|")
 				item3 = parse(tmp, "|")
@@ -327,7 +327,7 @@ Friend Class frmData
 			multi_test = multi_test & grd.Item(2, cont).Value & ";"
 		Next cont
 		
-		SaveSetting("ShockAnalyzer20", "profiles", "test_seq", test_seq)
+		SaveSetting(app_name, "profiles", "test_seq", test_seq)
 	End Sub
 	
 	Private Sub cmdEmpezar_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdEmpezar.Click
@@ -349,7 +349,7 @@ Friend Class frmData
 		' The current raw reading of channel 1 becomes the new zero. SetDataScales must run
 		' afterwards for it to take effect.
 		loadcell_zero = ch_raw(1)
-		SaveSetting("ShockAnalyzer20", "channels", "ch01_zero", Str(loadcell_zero))
+		SaveSetting(app_name, "channels", "ch01_zero", Str(loadcell_zero))
 		
 		SetDataScales()
 	End Sub
@@ -461,7 +461,7 @@ Friend Class frmData
 	Private Sub cmbProfiles_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbProfiles.SelectedIndexChanged
 		If cmbProfiles.Items.Count > 0 And cmbProfiles.SelectedIndex >= 0 Then
 			selected = cmbProfiles.SelectedIndex
-			SaveSetting("ShockAnalyzer20", "profiles", "selected", selected)
+			SaveSetting(app_name, "profiles", "selected", selected)
 			SaveProfiles()
 			
 			' This stops CellValidated from writing the half-loaded grid back into the profile.
@@ -505,13 +505,13 @@ Friend Class frmData
 		Dim cont, tmp As Integer
 		Dim txt As String
 		
-		tmp = GetSetting("ShockAnalyzer20", "profiles", "number", 0)
-		selected = GetSetting("ShockAnalyzer20", "profiles", "selected", 0)
+		tmp = GetSetting(app_name, "profiles", "number", 0)
+		selected = GetSetting(app_name, "profiles", "selected", 0)
 		cmbProfiles.Items.Clear()
 		' Mono loads the dialog again at every showing, so the sequences are read afresh too.
 		profiles.Clear()
 		For cont = 0 To tmp - 1
-			txt = GetSetting("ShockAnalyzer20", "profiles", "profile_" & cont, "")
+			txt = GetSetting(app_name, "profiles", "profile_" & cont, "")
 			' parse takes the name out of "name|sequence" first, and what remains is kept as the
 			' sequence.
 			cmbProfiles.Items.Add(parse(txt, "|"))
@@ -550,11 +550,11 @@ Friend Class frmData
 		On Error Resume Next
 		' The whole section is deleted and rewritten so that rows the user removed leave no keys
 		' behind. An error from deleting a section that does not exist is ignored.
-		DeleteSetting("ShockAnalyzer20", "features")
+		DeleteSetting(app_name, "features")
 		On Error GoTo 0
 		test_comment = ""
 		
-		SaveSetting("ShockAnalyzer20", "features", "generate_filename", chkGenerateFilename.Checked)
+		SaveSetting(app_name, "features", "generate_filename", chkGenerateFilename.Checked)
 		
 		For cont = 0 To grdFeatures.Rows.Count - 1
 			item1 = grdFeatures.Rows(cont).Cells(0).Value
@@ -564,7 +564,7 @@ Friend Class frmData
 			If item1 <> "" Then
 				' Rows with no name are skipped and the keys are numbered without a gap, since
 				' loading stops at the first missing featureN key.
-				SaveSetting("ShockAnalyzer20", "features", "feature" & saved, item1 & "|" & item3 & "|" & item2)
+				SaveSetting(app_name, "features", "feature" & saved, item1 & "|" & item3 & "|" & item2)
 				saved += 1
 				test_comment = test_comment & item1 & ": " & item3 & vbCrLf
 				If item2 <> 0 Then
@@ -587,15 +587,15 @@ Friend Class frmData
 		Dim cont As Integer
 		Dim txt As String
 		
-		SaveSetting("ShockAnalyzer20", "profiles", "number", cmbProfiles.Items.Count)
+		SaveSetting(app_name, "profiles", "number", cmbProfiles.Items.Count)
 		For cont = 0 To cmbProfiles.Items.Count - 1
 			txt = cmbProfiles.Items(cont)
-			SaveSetting("ShockAnalyzer20", "profiles", "profile_" & cont, txt & "|" & profiles(cont + 1))
+			SaveSetting(app_name, "profiles", "profile_" & cont, txt & "|" & profiles(cont + 1))
 		Next cont
 		On Error Resume Next
 		' After the loop, cont equals the count. This removes the one key left over after a single
 		' removal and ignores the error when that key is absent.
-		DeleteSetting("ShockAnalyzer20", "profiles", "profile_" & cont)
+		DeleteSetting(app_name, "profiles", "profile_" & cont)
 		On Error GoTo 0
 	End Sub
 	

@@ -147,9 +147,9 @@ Public Class frmSpringTest
 
             ' Str always writes a period as the decimal separator and puts a leading space before
             ' non-negative values.
-            SaveSetting("ShockAnalyzer20", "main", "spring_offset", Str(latest_spring_offset))
-            SaveSetting("ShockAnalyzer20", "main", "spring_slope", Str(latest_spring_slope))
-            SaveSetting("ShockAnalyzer20", "main", "spring_test_date", spring_test_date.ToString)
+            SaveSetting(app_name, "main", "spring_offset", Str(latest_spring_offset))
+            SaveSetting(app_name, "main", "spring_slope", Str(latest_spring_slope))
+            SaveSetting(app_name, "main", "spring_test_date", spring_test_date.ToString)
 
         End If
 

@@ -625,9 +625,9 @@ Friend Class frmData
 	End Sub
 
     Private Sub frmData_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-		' Calibration starts by sending 207 with 512. This sends 207 with 0 on every close
+		' Calibration starts by sending CMD_PWM with 512. This sends CMD_PWM with 0 on every close
 		' request.
-		SendCommand(207, 0)
+		SendCommand(CMD_PWM, 0)
 	End Sub
 
     Private Sub grdFeatures_CurrentCellDirtyStateChanged(sender As Object, e As System.EventArgs) Handles grdFeatures.CurrentCellDirtyStateChanged
@@ -651,7 +651,7 @@ Friend Class frmData
             max_speed_loops = 0
             min_loops = 0
 
-            SendCommand(207, 512)     ''speedcal
+            SendCommand(CMD_PWM, 512)     ''speedcal
             cmdCalibrateMax.Text = msg(147)
         Else
             StopMaxSpeedtest()

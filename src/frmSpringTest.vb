@@ -45,8 +45,8 @@ Public Class frmSpringTest
 
         gr.Clear(Color.Black)
 
-        ' The tick handler sends command 207 again with 0 once the test has finished.
-        SendCommand(207, min_PWM)
+        ' The tick handler sends CMD_PWM again with 0 once the test has finished.
+        SendCommand(CMD_PWM, min_PWM)
 
     End Sub
 
@@ -118,7 +118,7 @@ Public Class frmSpringTest
             ' once.
             tmrSpringTest.Enabled = False
 
-            SendCommand(207, 0)
+            SendCommand(CMD_PWM, 0)
 
             ' The last bound is exclusive, so a length of 100 fits samples 0 to 98.
             Regresion(0, spring_test_length - 1, test_spring_slope, test_spring_offset)

@@ -673,7 +673,7 @@ Friend Class frmData
                     If max_speed_detected_ms > 100 Then ' lo dejo en 100mm/s
                         max_speed_loops = max_speed_loops + 1
 
-                        If max_speed_loops > 3 Then   ''speedcal
+                        If max_speed_loops > MAX_LOOPS Then   ''speedcal
                             StopMaxSpeedtest()
                         End If
                     End If
@@ -688,8 +688,8 @@ Friend Class frmData
         cmdCalibrateMax.Text = "Calibrate"    ''speedcal
 
         ' A value is offered only when the stop came from stable detection. Pressing the button to
-        ' stop leaves max_speed_loops at 3 or less.
-        If max_speed_loops > 3 Then   ''speedcal
+        ' stop leaves max_speed_loops at MAX_LOOPS or less.
+        If max_speed_loops > MAX_LOOPS Then   ''speedcal
             If MsgBox("Detected VFD Max Speed was: " & myFormat(max_speed_detected_ms, 1) & vbCrLf & "Do you want to use this value?", MsgBoxStyle.Question + MsgBoxStyle.OkCancel) = MsgBoxResult.Ok Then
                 ' The motor ran at 50%, so full speed is the detected speed divided by 0.5. For
                 ' example, 600 becomes 1200, in the same units as max_peak_speed.

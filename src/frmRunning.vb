@@ -120,7 +120,7 @@ Public Class frmRunning
         ' velocidad
         position = (position + pos_ant * my_filter_size) / (my_filter_size + 1)
         ' Treats samples as 1 ms apart.
-        velocidad = (position - pos_ant) / (0.001)
+        velocidad = (position - pos_ant) / INTERVAL
 
         ' End of test (max position)
         Dim r As Integer = IsPositionMax(position)

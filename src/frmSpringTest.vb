@@ -162,9 +162,6 @@ Public Class frmSpringTest
         Static force_filter(50), pwm_filter(50) As Double
         Static errd As Boolean = False
         Static previous_position As Double
-        Static actual_speed As Double
-        Static previous_speed As Double
-        Static actual_filter_size As Double = filter_size
 
         ' A sample at or beyond the capacity is dropped, and the error is shown only once.
         If cont < SPRING_TEST_MAX_LENGTH Then
@@ -202,9 +199,6 @@ Public Class frmSpringTest
                 position = (value + previous_position * filter_size) / (filter_size + 1)
 
                 data(cont, channel) = force_filter(filter_size)
-
-                ' Dividing by 0.001 treats the samples as 1 ms apart.
-                actual_speed = (data(cont, channel) - previous_position) / 0.001
 
                 If init Then
                     init = False
@@ -247,7 +241,6 @@ Public Class frmSpringTest
                 End If
 
                 previous_position = data(cont, channel)
-                previous_speed = actual_speed
 
                 spring_test_length += 1
 

@@ -51,14 +51,7 @@ Public Class frmSpringTest
     End Sub
 
     Private Sub frmSpringTest_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        Dim key As Short, modifier As Short
-
-        key = e.KeyCode
-
-        modifier = e.KeyData \ &H10000
-
-        ' Key code 27 is Escape.
-        If key = 27 Then Close()
+        If e.KeyCode = Keys.Escape Then Close()
     End Sub
 
     Private Sub tmrSpringTest_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrSpringTest.Tick

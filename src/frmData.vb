@@ -269,7 +269,6 @@ Friend Class frmData
 	
 	Private Sub frmData_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 		Dim KeyCode As Short = eventArgs.KeyCode
-		Dim Shift As Short = eventArgs.KeyData \ &H10000
         If KeyCode = System.Windows.Forms.Keys.Escape Then Me.Close()
         If KeyCode = System.Windows.Forms.Keys.F5 Then cmdEmpezar_Click(cmdEmpezar, New System.EventArgs())
         If KeyCode = System.Windows.Forms.Keys.Enter Then

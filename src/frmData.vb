@@ -243,13 +243,13 @@ Friend Class frmData
 		txtTestName.Text = test_Name
 		cmdEmpezar.Text = msg(64)
 		' A CheckState value of 0 means unchecked and 1 means checked.
-		chkBorrar.CheckState = CShort(single_test)
+		chkBorrar.CheckState = single_test
 		
 		UpdateVariables()
 	End Sub
 	
 	Private Sub chkBorrar_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkBorrar.CheckStateChanged
-		single_test = CShort(chkBorrar.CheckState)
+		single_test = chkBorrar.CheckState
 	End Sub
 	
 	Private Sub txtTestName_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles txtTestName.Validating

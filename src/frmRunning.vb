@@ -62,24 +62,24 @@ Public Class frmRunning
     End Sub
 
     Sub dibujar(ByVal position As Single)
-        Static rmin As Single = -1000
-        Static rmax As Single = 1000
+        Static rmax As Single = -1000
+        Static rmin As Single = 1000
         Static medio, scale As Single
         Static pos_ant As Single
         Dim my_filter_size = filter_size
 
-        ' rmin tracks the highest position and rmax the lowest, so the first sample replaces both.
+        ' rmax tracks the highest position and rmin the lowest, so the first sample replaces both.
         ' A zero range gives an infinite ratio and the Math.Min caps scale at 100.
-        If position > rmin Then
-            rmin = position
-            medio = (rmin + rmax) / 2
-            ' For example, height 336 and range 10 gives 336 / 10 * 0.8 = 26.88 pixels per unit.
-            scale = Math.Min(im.Height / (rmin - rmax) * 0.8, 100)
-        End If
-        If position < rmax Then
+        If position > rmax Then
             rmax = position
-            medio = (rmin + rmax) / 2
-            scale = Math.Min(im.Height / (rmin - rmax) * 0.8, 100)
+            medio = (rmax + rmin) / 2
+            ' For example, height 336 and range 10 gives 336 / 10 * 0.8 = 26.88 pixels per unit.
+            scale = Math.Min(im.Height / (rmax - rmin) * 0.8, 100)
+        End If
+        If position < rmin Then
+            rmin = position
+            medio = (rmax + rmin) / 2
+            scale = Math.Min(im.Height / (rmax - rmin) * 0.8, 100)
         End If
 
         ' After the last step, 10 more samples are drawn before the form closes.

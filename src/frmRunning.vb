@@ -123,18 +123,18 @@ Public Class frmRunning
         velocidad = (position - pos_ant) / INTERVAL
 
         ' End of test (max position)
-        Dim r As Integer = IsPositionMax(position)
+        Dim max_index As Integer = IsPositionMax(position)
         ' A result of 0 counts as no maximum.
-        If r <> Nothing And counter > 1 Then
+        If max_index <> Nothing And counter > 1 Then
 
-            Dim diferencia = counter - r
+            Dim diferencia = counter - max_index
 
             If modulo.status = 0 Then
                 ' rellena vueltas no contadas
                 gr.FillRectangle(Brushes.White, prev_counter, 0, counter + 1, im.Height)
 
-                ' While waiting, the samples after r, plus OVERHEAD_SAMPLES before them, are moved
-                ' down to prev_counter, so the buffer keeps only this tail.
+                ' While waiting, the samples after max_index, plus OVERHEAD_SAMPLES before them, are
+                ' moved down to prev_counter, so the buffer keeps only this tail.
                 If esperar = 0 And ((counter - 1 - OVERHEAD_SAMPLES) - diferencia) >= 0 Then
                     ' descartamos las muestras incompletas
                     Dim j As Integer = counter - diferencia - OVERHEAD_SAMPLES

@@ -125,7 +125,7 @@ Public Class frmRunning
         ' End of test (max position)
         Dim max_index As Integer = IsPositionMax(position)
         ' A result of 0 counts as no maximum.
-        If max_index <> Nothing And counter > 1 Then
+        If max_index <> 0 And counter > 1 Then
 
             Dim diferencia = counter - max_index
 
@@ -244,8 +244,8 @@ Public Class frmRunning
 
         esperar = Val(parse(test_seq, ","))
         vueltas_total = Val(parse(test_seq, ";"))
-        ' Nothing sets status to 0, the waiting phase, until Siguiente_vuelta has used up esperar.
-        status = Nothing
+        ' This sets status to 0, the waiting phase, until Siguiente_vuelta has used up esperar.
+        status = 0
 
         estado.Panels(0).Text = "Step: " & paso
 

@@ -208,11 +208,11 @@ Public Class frmRunning
         ' The loop ends only once parse has left s empty; s is a copy, so test_seq itself is still
         ' whole for siguiente_paso.
         Do While s <> ""
-            Dim old_s As String
-            old_s = parse(s, ";")
-            speed = parse(old_s, ",")
-            wait = parse(old_s, ",")
-            records = old_s
+            Dim entry As String
+            entry = parse(s, ";")
+            speed = parse(entry, ",")
+            wait = parse(entry, ",")
+            records = entry
 
             lst.Items.Add(speed)
             lst.Items(lst.Items.Count - 1).SubItems.Add(wait)

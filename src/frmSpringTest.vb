@@ -82,9 +82,9 @@ Public Class frmSpringTest
         gr.Clear(Color.Black)
 
         ' Flipped as the plotted points are.
-        Dim meh As Integer = im.Height - ((maxPosForce - offsetY) * scaleY + im.Height / 2)
-        gr.DrawLine(Pens.Yellow, 0, meh, im.Width, meh)
-        gr.DrawString("0 N", Font, Brushes.Yellow, 0, meh)
+        Dim maxPosForceY As Integer = im.Height - ((maxPosForce - offsetY) * scaleY + im.Height / 2)
+        gr.DrawLine(Pens.Yellow, 0, maxPosForceY, im.Width, maxPosForceY)
+        gr.DrawString("0 N", Font, Brushes.Yellow, 0, maxPosForceY)
 
         For i = 0 To spring_test_length - 1
             ' Readings are centred on the bitmap and Y is flipped so more force plots higher. For

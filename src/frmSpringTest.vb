@@ -198,12 +198,12 @@ Public Class frmSpringTest
                     position = value
                 End If
 
-                Dim maxPosition As Integer
+                Dim maxIndex As Integer
 
                 ' A nonzero result is used below as the sample index of the maximum.
-                maxPosition = IsPositionMax(data(cont, channel))
+                maxIndex = IsPositionMax(data(cont, channel))
 
-                If (maxPosition <> 0) And (counter > 1) Then
+                If (maxIndex <> 0) And (counter > 1) Then
 
                     loop_spring_test = loop_spring_test + 1
 
@@ -212,12 +212,12 @@ Public Class frmSpringTest
                         ' Samples from the maximum onward are moved to row 0. With cont 500 and a
                         ' maximum at 420, rows 0 to 80 are filled, which the length counts (with
                         ' this sample, added below). Resetting cont affects only this call.
-                        counter = cont - maxPosition
+                        counter = cont - maxIndex
 
-                        For i = 0 To cont - maxPosition
+                        For i = 0 To cont - maxIndex
 
-                            data(i, 0) = data(maxPosition + i, 0)
-                            data(i, 1) = data(maxPosition + i, 1)
+                            data(i, 0) = data(maxIndex + i, 0)
+                            data(i, 1) = data(maxIndex + i, 1)
 
                         Next
 

@@ -152,7 +152,7 @@ Public Class frmSpringTest
 
     Sub addSample(ByVal cont As Long, ByVal channel As Short, ByVal value As Double)
         Dim scale As Object, i As Integer, j As Integer
-        Static force_filter(50), pwm_filter(50) As Double
+        Static position_filter(50), force_filter(50) As Double
         Static errd As Boolean = False
         Static previous_position As Double
 
@@ -176,14 +176,14 @@ Public Class frmSpringTest
 
                 End If
 
-                force_filter(0) = value
+                position_filter(0) = value
 
                 ' This is a chain of averaging stages, and the last stage is the output, so
                 ' filter_size must not exceed 50. A step from 0 to 8 through 3 zeroed stages first
                 ' outputs 4, then 2, then 1.
                 For i = 1 To filter_size
 
-                    force_filter(i) = (force_filter(i) + force_filter(i - 1)) / 2
+                    position_filter(i) = (position_filter(i) + position_filter(i - 1)) / 2
 
                 Next i
 
@@ -191,7 +191,7 @@ Public Class frmSpringTest
                 ' value of 14, the result is 11.
                 position = (value + previous_position * filter_size) / (filter_size + 1)
 
-                data(cont, channel) = force_filter(filter_size)
+                data(cont, channel) = position_filter(filter_size)
 
                 If init Then
                     init = False
@@ -239,15 +239,15 @@ Public Class frmSpringTest
 
             ElseIf channel = 1 Then
 
-                pwm_filter(0) = value
+                force_filter(0) = value
 
                 For j = 1 To filter_size
 
-                    pwm_filter(j) = (pwm_filter(j) + pwm_filter(j - 1)) / 2
+                    force_filter(j) = (force_filter(j) + force_filter(j - 1)) / 2
 
                 Next j
 
-                data(cont, channel) = pwm_filter(filter_size)
+                data(cont, channel) = force_filter(filter_size)
 
             End If
 

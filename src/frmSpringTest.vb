@@ -337,12 +337,12 @@ Public Class frmSpringTest
     End Sub
 
     Private Sub tmrClose_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrClose.Tick
-        Static doc As Boolean = False
+        Static armed As Boolean = False
 
         ' The first tick only arms the flag, so the form closes on the second tick, about 4 s
         ' after the timer is enabled.
-        If doc Then Me.Close()
-        doc = True
+        If armed Then Me.Close()
+        armed = True
 
     End Sub
 

@@ -107,9 +107,9 @@ Friend Class frmData
 	End Sub
 	
 	Private Sub LoadFeaturesGrid()
-		Dim item3, tmp As String
-		Dim item1 As String
-		Dim item2 As Boolean
+		Dim feature_value, tmp As String
+		Dim feature_name As String
+		Dim in_filename As Boolean
 		Dim cont As Integer
 		
 		cargando = True
@@ -118,10 +118,10 @@ Friend Class frmData
 		Do 
 			tmp = GetSetting(app_name, "features", "feature" & cont, "")
 			If tmp <> "" Then
-				item1 = parse(tmp, "|")
-				item3 = parse(tmp, "|")
-				item2 = Val(parse(tmp, "|"))
-				grdFeatures.Rows.Add(item1, item3, item2)
+				feature_name = parse(tmp, "|")
+				feature_value = parse(tmp, "|")
+				in_filename = Val(parse(tmp, "|"))
+				grdFeatures.Rows.Add(feature_name, feature_value, in_filename)
 				' parse may leave tmp empty after the last field. Setting it non-empty keeps the
 				' loop reading the next key, so the loop ends only through the Exit Sub at the
 				' first missing key.
@@ -539,9 +539,9 @@ Friend Class frmData
 	
 	Private Sub SaveFeatures()
 		Dim cont, saved As Integer
-		Dim item1 As String
-		Dim item2 As Integer
-		Dim item3 As String
+		Dim feature_name As String
+		Dim in_filename As Integer
+		Dim feature_value As String
 		Dim txt As String = ""
 		Dim ln As Integer
 		
@@ -556,18 +556,18 @@ Friend Class frmData
 		SaveSetting(app_name, "features", "generate_filename", chkGenerateFilename.Checked)
 		
 		For cont = 0 To grdFeatures.Rows.Count - 1
-			item1 = grdFeatures.Rows(cont).Cells(0).Value
-			item3 = grdFeatures.Rows(cont).Cells(1).Value
+			feature_name = grdFeatures.Rows(cont).Cells(0).Value
+			feature_value = grdFeatures.Rows(cont).Cells(1).Value
 			' An unset checkbox cell counts as 0.
-			item2 = IIf(grdFeatures.Rows(cont).Cells(2).Value, 1, 0)
-			If item1 <> "" Then
+			in_filename = IIf(grdFeatures.Rows(cont).Cells(2).Value, 1, 0)
+			If feature_name <> "" Then
 				' Rows with no name are skipped and the keys are numbered without a gap, since
 				' loading stops at the first missing featureN key.
-				SaveSetting(app_name, "features", "feature" & saved, item1 & "|" & item3 & "|" & item2)
+				SaveSetting(app_name, "features", "feature" & saved, feature_name & "|" & feature_value & "|" & in_filename)
 				saved += 1
-				test_comment = test_comment & item1 & ": " & item3 & vbCrLf
-				If item2 <> 0 Then
-                    txt = txt & item3 & "_"
+				test_comment = test_comment & feature_name & ": " & feature_value & vbCrLf
+				If in_filename <> 0 Then
+                    txt = txt & feature_value & "_"
 				End If
 			End If
 		Next cont

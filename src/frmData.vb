@@ -501,15 +501,15 @@ Friend Class frmData
 	End Sub
 	
 	Private Sub LoadProfiles()
-		Dim cont, tmp As Integer
+		Dim cont, profile_count As Integer
 		Dim txt As String
 		
-		tmp = GetSetting(app_name, "profiles", "number", 0)
+		profile_count = GetSetting(app_name, "profiles", "number", 0)
 		selected = GetSetting(app_name, "profiles", "selected", 0)
 		cmbProfiles.Items.Clear()
 		' Mono loads the dialog again at every showing, so the sequences are read afresh too.
 		profiles.Clear()
-		For cont = 0 To tmp - 1
+		For cont = 0 To profile_count - 1
 			txt = GetSetting(app_name, "profiles", "profile_" & cont, "")
 			' parse takes the name out of "name|sequence" first, and what remains is kept as the
 			' sequence.
@@ -518,12 +518,12 @@ Friend Class frmData
 		Next cont
 		
 		' A stored selection outside the list is ignored, so no profile is selected.
-		If tmp > 0 And selected >= 0 And selected < tmp Then
+		If profile_count > 0 And selected >= 0 And selected < profile_count Then
 			cmbProfiles.SelectedIndex = selected
 		End If
 		' With no stored profiles, one empty profile is created so selected always points at an
 		' entry.
-		If tmp = 0 Then NewProfile()
+		If profile_count = 0 Then NewProfile()
 	End Sub
 	
 	Private Sub NewProfile()

@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 Imports VB = Microsoft.VisualBasic
-Imports System.io
+Imports System.IO
 
 Friend Class frmData
 	Inherits System.Windows.Forms.Form

@@ -239,7 +239,7 @@ Public Class frmRunning
         ' means the sequence is finished.
         speed = Val(parse(test_seq, ","))
 
-        UpdateSpeed(Val(speed))
+        UpdateSpeed(speed)
         UpdateSpeed(speed)          ' This setpoint is mandatory. Problems with spring test
 
         esperar = Val(parse(test_seq, ","))

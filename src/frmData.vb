@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 Imports VB = Microsoft.VisualBasic
-Imports System.io
+Imports System.IO
 
 Friend Class frmData
 	Inherits System.Windows.Forms.Form
@@ -88,7 +88,7 @@ Friend Class frmData
 		Me.Left = 0
 		tmrRPM.Enabled = True
 		
-		test_seq = GetSetting("ShockAnalyzer20", "profiles", "test_seq", "")
+		test_seq = GetSetting(app_name, "profiles", "test_seq", "")
 		LoadTestSeq()
 		
 		Me.Left = (Screen.PrimaryScreen.Bounds.Width - Me.Width) / 2
@@ -97,7 +97,7 @@ Friend Class frmData
         cargando = True
         ' cargando makes the CheckedChanged handler's SaveFeatures exit early. Without it,
         ' SaveFeatures would delete the stored features section while the grid is still empty.
-        chkGenerateFilename.Checked = GetSetting("ShockAnalyzer20", "features", "generate_filename", 1)
+        chkGenerateFilename.Checked = GetSetting(app_name, "features", "generate_filename", 1)
         cargando = False
 		
 		LoadProfiles()
@@ -107,21 +107,21 @@ Friend Class frmData
 	End Sub
 	
 	Private Sub LoadFeaturesGrid()
-		Dim item3, tmp As String
-		Dim item1 As String
-		Dim item2 As Boolean
+		Dim feature_value, tmp As String
+		Dim feature_name As String
+		Dim in_filename As Boolean
 		Dim cont As Integer
 		
 		cargando = True
 		
 		grdFeatures.Rows.Clear()
 		Do 
-			tmp = GetSetting("ShockAnalyzer20", "features", "feature" & cont, "")
+			tmp = GetSetting(app_name, "features", "feature" & cont, "")
 			If tmp <> "" Then
-				item1 = parse(tmp, "|")
-				item3 = parse(tmp, "|")
-				item2 = Val(parse(tmp, "|"))
-				grdFeatures.Rows.Add(item1, item3, item2)
+				feature_name = parse(tmp, "|")
+				feature_value = parse(tmp, "|")
+				in_filename = Val(parse(tmp, "|"))
+				grdFeatures.Rows.Add(feature_name, feature_value, in_filename)
 				' parse may leave tmp empty after the last field. Setting it non-empty keeps the
 				' loop reading the next key, so the loop ends only through the Exit Sub at the
 				' first missing key.
@@ -243,13 +243,13 @@ Friend Class frmData
 		txtTestName.Text = test_Name
 		cmdEmpezar.Text = msg(64)
 		' A CheckState value of 0 means unchecked and 1 means checked.
-		chkBorrar.CheckState = CShort(single_test)
+		chkBorrar.CheckState = single_test
 		
 		UpdateVariables()
 	End Sub
 	
 	Private Sub chkBorrar_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkBorrar.CheckStateChanged
-		single_test = CShort(chkBorrar.CheckState)
+		single_test = chkBorrar.CheckState
 	End Sub
 	
 	Private Sub txtTestName_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles txtTestName.Validating
@@ -269,7 +269,6 @@ Friend Class frmData
 	
 	Private Sub frmData_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 		Dim KeyCode As Short = eventArgs.KeyCode
-		Dim Shift As Short = eventArgs.KeyData \ &H10000
         If KeyCode = System.Windows.Forms.Keys.Escape Then Me.Close()
         If KeyCode = System.Windows.Forms.Keys.F5 Then cmdEmpezar_Click(cmdEmpezar, New System.EventArgs())
         If KeyCode = System.Windows.Forms.Keys.Enter Then
@@ -327,7 +326,7 @@ Friend Class frmData
 			multi_test = multi_test & grd.Item(2, cont).Value & ";"
 		Next cont
 		
-		SaveSetting("ShockAnalyzer20", "profiles", "test_seq", test_seq)
+		SaveSetting(app_name, "profiles", "test_seq", test_seq)
 	End Sub
 	
 	Private Sub cmdEmpezar_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdEmpezar.Click
@@ -349,7 +348,7 @@ Friend Class frmData
 		' The current raw reading of channel 1 becomes the new zero. SetDataScales must run
 		' afterwards for it to take effect.
 		loadcell_zero = ch_raw(1)
-		SaveSetting("ShockAnalyzer20", "channels", "ch01_zero", Str(loadcell_zero))
+		SaveSetting(app_name, "channels", "ch01_zero", Str(loadcell_zero))
 		
 		SetDataScales()
 	End Sub
@@ -461,7 +460,7 @@ Friend Class frmData
 	Private Sub cmbProfiles_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbProfiles.SelectedIndexChanged
 		If cmbProfiles.Items.Count > 0 And cmbProfiles.SelectedIndex >= 0 Then
 			selected = cmbProfiles.SelectedIndex
-			SaveSetting("ShockAnalyzer20", "profiles", "selected", selected)
+			SaveSetting(app_name, "profiles", "selected", selected)
 			SaveProfiles()
 			
 			' This stops CellValidated from writing the half-loaded grid back into the profile.
@@ -502,16 +501,16 @@ Friend Class frmData
 	End Sub
 	
 	Private Sub LoadProfiles()
-		Dim cont, tmp As Integer
+		Dim cont, profile_count As Integer
 		Dim txt As String
 		
-		tmp = GetSetting("ShockAnalyzer20", "profiles", "number", 0)
-		selected = GetSetting("ShockAnalyzer20", "profiles", "selected", 0)
+		profile_count = GetSetting(app_name, "profiles", "number", 0)
+		selected = GetSetting(app_name, "profiles", "selected", 0)
 		cmbProfiles.Items.Clear()
 		' Mono loads the dialog again at every showing, so the sequences are read afresh too.
 		profiles.Clear()
-		For cont = 0 To tmp - 1
-			txt = GetSetting("ShockAnalyzer20", "profiles", "profile_" & cont, "")
+		For cont = 0 To profile_count - 1
+			txt = GetSetting(app_name, "profiles", "profile_" & cont, "")
 			' parse takes the name out of "name|sequence" first, and what remains is kept as the
 			' sequence.
 			cmbProfiles.Items.Add(parse(txt, "|"))
@@ -519,12 +518,12 @@ Friend Class frmData
 		Next cont
 		
 		' A stored selection outside the list is ignored, so no profile is selected.
-		If tmp > 0 And selected >= 0 And selected < tmp Then
+		If profile_count > 0 And selected >= 0 And selected < profile_count Then
 			cmbProfiles.SelectedIndex = selected
 		End If
 		' With no stored profiles, one empty profile is created so selected always points at an
 		' entry.
-		If tmp = 0 Then NewProfile()
+		If profile_count = 0 Then NewProfile()
 	End Sub
 	
 	Private Sub NewProfile()
@@ -540,9 +539,9 @@ Friend Class frmData
 	
 	Private Sub SaveFeatures()
 		Dim cont, saved As Integer
-		Dim item1 As String
-		Dim item2 As Integer
-		Dim item3 As String
+		Dim feature_name As String
+		Dim in_filename As Integer
+		Dim feature_value As String
 		Dim txt As String = ""
 		Dim ln As Integer
 		
@@ -550,25 +549,25 @@ Friend Class frmData
 		On Error Resume Next
 		' The whole section is deleted and rewritten so that rows the user removed leave no keys
 		' behind. An error from deleting a section that does not exist is ignored.
-		DeleteSetting("ShockAnalyzer20", "features")
+		DeleteSetting(app_name, "features")
 		On Error GoTo 0
 		test_comment = ""
 		
-		SaveSetting("ShockAnalyzer20", "features", "generate_filename", chkGenerateFilename.Checked)
+		SaveSetting(app_name, "features", "generate_filename", chkGenerateFilename.Checked)
 		
 		For cont = 0 To grdFeatures.Rows.Count - 1
-			item1 = grdFeatures.Rows(cont).Cells(0).Value
-			item3 = grdFeatures.Rows(cont).Cells(1).Value
+			feature_name = grdFeatures.Rows(cont).Cells(0).Value
+			feature_value = grdFeatures.Rows(cont).Cells(1).Value
 			' An unset checkbox cell counts as 0.
-			item2 = IIf(grdFeatures.Rows(cont).Cells(2).Value, 1, 0)
-			If item1 <> "" Then
+			in_filename = IIf(grdFeatures.Rows(cont).Cells(2).Value, 1, 0)
+			If feature_name <> "" Then
 				' Rows with no name are skipped and the keys are numbered without a gap, since
 				' loading stops at the first missing featureN key.
-				SaveSetting("ShockAnalyzer20", "features", "feature" & saved, item1 & "|" & item3 & "|" & item2)
+				SaveSetting(app_name, "features", "feature" & saved, feature_name & "|" & feature_value & "|" & in_filename)
 				saved += 1
-				test_comment = test_comment & item1 & ": " & item3 & vbCrLf
-				If item2 <> 0 Then
-                    txt = txt & item3 & "_"
+				test_comment = test_comment & feature_name & ": " & feature_value & vbCrLf
+				If in_filename <> 0 Then
+                    txt = txt & feature_value & "_"
 				End If
 			End If
 		Next cont
@@ -587,15 +586,15 @@ Friend Class frmData
 		Dim cont As Integer
 		Dim txt As String
 		
-		SaveSetting("ShockAnalyzer20", "profiles", "number", cmbProfiles.Items.Count)
+		SaveSetting(app_name, "profiles", "number", cmbProfiles.Items.Count)
 		For cont = 0 To cmbProfiles.Items.Count - 1
 			txt = cmbProfiles.Items(cont)
-			SaveSetting("ShockAnalyzer20", "profiles", "profile_" & cont, txt & "|" & profiles(cont + 1))
+			SaveSetting(app_name, "profiles", "profile_" & cont, txt & "|" & profiles(cont + 1))
 		Next cont
 		On Error Resume Next
 		' After the loop, cont equals the count. This removes the one key left over after a single
 		' removal and ignores the error when that key is absent.
-		DeleteSetting("ShockAnalyzer20", "profiles", "profile_" & cont)
+		DeleteSetting(app_name, "profiles", "profile_" & cont)
 		On Error GoTo 0
 	End Sub
 	
@@ -625,9 +624,9 @@ Friend Class frmData
 	End Sub
 
     Private Sub frmData_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-		' Calibration starts by sending 207 with 512. This sends 207 with 0 on every close
+		' Calibration starts by sending CMD_PWM with 512. This sends CMD_PWM with 0 on every close
 		' request.
-		SendCommand(207, 0)
+		SendCommand(CMD_PWM, 0)
 	End Sub
 
     Private Sub grdFeatures_CurrentCellDirtyStateChanged(sender As Object, e As System.EventArgs) Handles grdFeatures.CurrentCellDirtyStateChanged
@@ -651,7 +650,7 @@ Friend Class frmData
             max_speed_loops = 0
             min_loops = 0
 
-            SendCommand(207, 512)     ''speedcal
+            SendCommand(CMD_PWM, 512)     ''speedcal
             cmdCalibrateMax.Text = msg(147)
         Else
             StopMaxSpeedtest()
@@ -673,7 +672,7 @@ Friend Class frmData
                     If max_speed_detected_ms > 100 Then ' lo dejo en 100mm/s
                         max_speed_loops = max_speed_loops + 1
 
-                        If max_speed_loops > 3 Then   ''speedcal
+                        If max_speed_loops > MAX_LOOPS Then   ''speedcal
                             StopMaxSpeedtest()
                         End If
                     End If
@@ -688,8 +687,8 @@ Friend Class frmData
         cmdCalibrateMax.Text = "Calibrate"    ''speedcal
 
         ' A value is offered only when the stop came from stable detection. Pressing the button to
-        ' stop leaves max_speed_loops at 3 or less.
-        If max_speed_loops > 3 Then   ''speedcal
+        ' stop leaves max_speed_loops at MAX_LOOPS or less.
+        If max_speed_loops > MAX_LOOPS Then   ''speedcal
             If MsgBox("Detected VFD Max Speed was: " & myFormat(max_speed_detected_ms, 1) & vbCrLf & "Do you want to use this value?", MsgBoxStyle.Question + MsgBoxStyle.OkCancel) = MsgBoxResult.Ok Then
                 ' The motor ran at 50%, so full speed is the detected speed divided by 0.5. For
                 ' example, 600 becomes 1200, in the same units as max_peak_speed.

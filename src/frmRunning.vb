@@ -62,24 +62,24 @@ Public Class frmRunning
     End Sub
 
     Sub dibujar(ByVal position As Single)
-        Static rmin As Single = -1000
-        Static rmax As Single = 1000
+        Static rmax As Single = -1000
+        Static rmin As Single = 1000
         Static medio, scale As Single
         Static pos_ant As Single
         Dim my_filter_size = filter_size
 
-        ' rmin tracks the highest position and rmax the lowest, so the first sample replaces both.
+        ' rmax tracks the highest position and rmin the lowest, so the first sample replaces both.
         ' A zero range gives an infinite ratio and the Math.Min caps scale at 100.
-        If position > rmin Then
-            rmin = position
-            medio = (rmin + rmax) / 2
-            ' For example, height 336 and range 10 gives 336 / 10 * 0.8 = 26.88 pixels per unit.
-            scale = Math.Min(im.Height / (rmin - rmax) * 0.8, 100)
-        End If
-        If position < rmax Then
+        If position > rmax Then
             rmax = position
-            medio = (rmin + rmax) / 2
-            scale = Math.Min(im.Height / (rmin - rmax) * 0.8, 100)
+            medio = (rmax + rmin) / 2
+            ' For example, height 336 and range 10 gives 336 / 10 * 0.8 = 26.88 pixels per unit.
+            scale = Math.Min(im.Height / (rmax - rmin) * 0.8, 100)
+        End If
+        If position < rmin Then
+            rmin = position
+            medio = (rmax + rmin) / 2
+            scale = Math.Min(im.Height / (rmax - rmin) * 0.8, 100)
         End If
 
         ' After the last step, 10 more samples are drawn before the form closes.
@@ -120,21 +120,21 @@ Public Class frmRunning
         ' velocidad
         position = (position + pos_ant * my_filter_size) / (my_filter_size + 1)
         ' Treats samples as 1 ms apart.
-        velocidad = (position - pos_ant) / (0.001)
+        velocidad = (position - pos_ant) / INTERVAL
 
         ' End of test (max position)
-        Dim r As Integer = IsPositionMax(position)
+        Dim max_index As Integer = IsPositionMax(position)
         ' A result of 0 counts as no maximum.
-        If r <> Nothing And counter > 1 Then
+        If max_index <> 0 And counter > 1 Then
 
-            Dim diferencia = counter - r
+            Dim diferencia = counter - max_index
 
             If modulo.status = 0 Then
                 ' rellena vueltas no contadas
                 gr.FillRectangle(Brushes.White, prev_counter, 0, counter + 1, im.Height)
 
-                ' While waiting, the samples after r, plus OVERHEAD_SAMPLES before them, are moved
-                ' down to prev_counter, so the buffer keeps only this tail.
+                ' While waiting, the samples after max_index, plus OVERHEAD_SAMPLES before them, are
+                ' moved down to prev_counter, so the buffer keeps only this tail.
                 If esperar = 0 And ((counter - 1 - OVERHEAD_SAMPLES) - diferencia) >= 0 Then
                     ' descartamos las muestras incompletas
                     Dim j As Integer = counter - diferencia - OVERHEAD_SAMPLES
@@ -208,11 +208,11 @@ Public Class frmRunning
         ' The loop ends only once parse has left s empty; s is a copy, so test_seq itself is still
         ' whole for siguiente_paso.
         Do While s <> ""
-            Dim old_s As String
-            old_s = parse(s, ";")
-            speed = parse(old_s, ",")
-            wait = parse(old_s, ",")
-            records = old_s
+            Dim entry As String
+            entry = parse(s, ";")
+            speed = parse(entry, ",")
+            wait = parse(entry, ",")
+            records = entry
 
             lst.Items.Add(speed)
             lst.Items(lst.Items.Count - 1).SubItems.Add(wait)
@@ -239,13 +239,13 @@ Public Class frmRunning
         ' means the sequence is finished.
         speed = Val(parse(test_seq, ","))
 
-        UpdateSpeed(Val(speed))
+        UpdateSpeed(speed)
         UpdateSpeed(speed)          ' This setpoint is mandatory. Problems with spring test
 
         esperar = Val(parse(test_seq, ","))
         vueltas_total = Val(parse(test_seq, ";"))
-        ' Nothing sets status to 0, the waiting phase, until Siguiente_vuelta has used up esperar.
-        status = Nothing
+        ' This sets status to 0, the waiting phase, until Siguiente_vuelta has used up esperar.
+        status = 0
 
         estado.Panels(0).Text = "Step: " & paso
 

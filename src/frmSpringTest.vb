@@ -45,20 +45,13 @@ Public Class frmSpringTest
 
         gr.Clear(Color.Black)
 
-        ' The tick handler sends command 207 again with 0 once the test has finished.
-        SendCommand(207, min_PWM)
+        ' The tick handler sends CMD_PWM again with 0 once the test has finished.
+        SendCommand(CMD_PWM, min_PWM)
 
     End Sub
 
     Private Sub frmSpringTest_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        Dim key As Short, modifier As Short
-
-        key = e.KeyCode
-
-        modifier = e.KeyData \ &H10000
-
-        ' Key code 27 is Escape.
-        If key = 27 Then Close()
+        If e.KeyCode = Keys.Escape Then Close()
     End Sub
 
     Private Sub tmrSpringTest_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrSpringTest.Tick
@@ -89,9 +82,9 @@ Public Class frmSpringTest
         gr.Clear(Color.Black)
 
         ' Flipped as the plotted points are.
-        Dim meh As Integer = im.Height - ((maxPosForce - offsetY) * scaleY + im.Height / 2)
-        gr.DrawLine(Pens.Yellow, 0, meh, im.Width, meh)
-        gr.DrawString("0 N", Font, Brushes.Yellow, 0, meh)
+        Dim maxPosForceY As Integer = im.Height - ((maxPosForce - offsetY) * scaleY + im.Height / 2)
+        gr.DrawLine(Pens.Yellow, 0, maxPosForceY, im.Width, maxPosForceY)
+        gr.DrawString("0 N", Font, Brushes.Yellow, 0, maxPosForceY)
 
         For i = 0 To spring_test_length - 1
             ' Readings are centred on the bitmap and Y is flipped so more force plots higher. For
@@ -118,7 +111,7 @@ Public Class frmSpringTest
             ' once.
             tmrSpringTest.Enabled = False
 
-            SendCommand(207, 0)
+            SendCommand(CMD_PWM, 0)
 
             ' The last bound is exclusive, so a length of 100 fits samples 0 to 98.
             Regresion(0, spring_test_length - 1, test_spring_slope, test_spring_offset)
@@ -147,9 +140,9 @@ Public Class frmSpringTest
 
             ' Str always writes a period as the decimal separator and puts a leading space before
             ' non-negative values.
-            SaveSetting("ShockAnalyzer20", "main", "spring_offset", Str(latest_spring_offset))
-            SaveSetting("ShockAnalyzer20", "main", "spring_slope", Str(latest_spring_slope))
-            SaveSetting("ShockAnalyzer20", "main", "spring_test_date", spring_test_date.ToString)
+            SaveSetting(app_name, "main", "spring_offset", Str(latest_spring_offset))
+            SaveSetting(app_name, "main", "spring_slope", Str(latest_spring_slope))
+            SaveSetting(app_name, "main", "spring_test_date", spring_test_date.ToString)
 
         End If
 
@@ -159,12 +152,9 @@ Public Class frmSpringTest
 
     Sub addSample(ByVal cont As Long, ByVal channel As Short, ByVal value As Double)
         Dim scale As Object, i As Integer, j As Integer
-        Static force_filter(50), pwm_filter(50) As Double
+        Static position_filter(50), force_filter(50) As Double
         Static errd As Boolean = False
         Static previous_position As Double
-        Static actual_speed As Double
-        Static previous_speed As Double
-        Static actual_filter_size As Double = filter_size
 
         ' A sample at or beyond the capacity is dropped, and the error is shown only once.
         If cont < SPRING_TEST_MAX_LENGTH Then
@@ -186,14 +176,14 @@ Public Class frmSpringTest
 
                 End If
 
-                force_filter(0) = value
+                position_filter(0) = value
 
                 ' This is a chain of averaging stages, and the last stage is the output, so
                 ' filter_size must not exceed 50. A step from 0 to 8 through 3 zeroed stages first
                 ' outputs 4, then 2, then 1.
                 For i = 1 To filter_size
 
-                    force_filter(i) = (force_filter(i) + force_filter(i - 1)) / 2
+                    position_filter(i) = (position_filter(i) + position_filter(i - 1)) / 2
 
                 Next i
 
@@ -201,22 +191,19 @@ Public Class frmSpringTest
                 ' value of 14, the result is 11.
                 position = (value + previous_position * filter_size) / (filter_size + 1)
 
-                data(cont, channel) = force_filter(filter_size)
-
-                ' Dividing by 0.001 treats the samples as 1 ms apart.
-                actual_speed = (data(cont, channel) - previous_position) / 0.001
+                data(cont, channel) = position_filter(filter_size)
 
                 If init Then
                     init = False
                     position = value
                 End If
 
-                Dim maxPosition As Integer
+                Dim maxIndex As Integer
 
                 ' A nonzero result is used below as the sample index of the maximum.
-                maxPosition = IsPositionMax(data(cont, channel))
+                maxIndex = IsPositionMax(data(cont, channel))
 
-                If (maxPosition <> 0) And (counter > 1) Then
+                If (maxIndex <> 0) And (counter > 1) Then
 
                     loop_spring_test = loop_spring_test + 1
 
@@ -225,12 +212,12 @@ Public Class frmSpringTest
                         ' Samples from the maximum onward are moved to row 0. With cont 500 and a
                         ' maximum at 420, rows 0 to 80 are filled, which the length counts (with
                         ' this sample, added below). Resetting cont affects only this call.
-                        counter = cont - maxPosition
+                        counter = cont - maxIndex
 
-                        For i = 0 To cont - maxPosition
+                        For i = 0 To cont - maxIndex
 
-                            data(i, 0) = data(maxPosition + i, 0)
-                            data(i, 1) = data(maxPosition + i, 1)
+                            data(i, 0) = data(maxIndex + i, 0)
+                            data(i, 1) = data(maxIndex + i, 1)
 
                         Next
 
@@ -247,21 +234,20 @@ Public Class frmSpringTest
                 End If
 
                 previous_position = data(cont, channel)
-                previous_speed = actual_speed
 
                 spring_test_length += 1
 
             ElseIf channel = 1 Then
 
-                pwm_filter(0) = value
+                force_filter(0) = value
 
                 For j = 1 To filter_size
 
-                    pwm_filter(j) = (pwm_filter(j) + pwm_filter(j - 1)) / 2
+                    force_filter(j) = (force_filter(j) + force_filter(j - 1)) / 2
 
                 Next j
 
-                data(cont, channel) = pwm_filter(filter_size)
+                data(cont, channel) = force_filter(filter_size)
 
             End If
 
@@ -351,12 +337,12 @@ Public Class frmSpringTest
     End Sub
 
     Private Sub tmrClose_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrClose.Tick
-        Static doc As Boolean = False
+        Static armed As Boolean = False
 
         ' The first tick only arms the flag, so the form closes on the second tick, about 4 s
         ' after the timer is enabled.
-        If doc Then Me.Close()
-        doc = True
+        If armed Then Me.Close()
+        armed = True
 
     End Sub
 

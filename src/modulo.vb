@@ -797,11 +797,11 @@ salir:
   End Function
 
   ''' <summary>
-  ''' A setting with no "$" is compared as it is: the empty password that no change has replaced
-  ''' yet, or one saved before passwords were hashed.
+  ''' A setting not of the form that HashPassword writes is compared as it is: the empty password
+  ''' that no change has replaced yet, or one saved before passwords were hashed, "$" or not.
   ''' </summary>
   Public Function CheckPassword(ByVal clave As String, ByVal guardada As String) As Boolean
-    If InStr(guardada, "$") = 0 Then Return clave = guardada
+    If Not Text.RegularExpressions.Regex.IsMatch(guardada, "^[A-Za-z0-9+/]{22}==\$[A-Za-z0-9+/]{43}=$") Then Return clave = guardada
     Return HashPassword(clave, Convert.FromBase64String(Split(guardada, "$")(0))) = guardada
   End Function
 

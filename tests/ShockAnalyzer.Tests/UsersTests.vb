@@ -14,11 +14,14 @@ Public Class UsersTests
         f.mnConfiguracion.PerformClick()
     End Sub
 
-    ''' <summary>Runs script on frmLogin, opened by Help > Change user or by the users button; cancels it if left open.</summary>
+    ''' <summary>Runs script on frmLogin, opened by Help > Change user or by the users button; cancels it if left open, also when script throws.</summary>
     Private Shared Sub Login(ByVal f As frmMain, ByVal script As Action(Of frmLogin), Optional ByVal byButton As Boolean = False)
         Ui.OnForm(Of frmLogin)(Sub(l) l.BeginInvoke(Sub()
-                                                        script(l)
-                                                        If l.Visible Then l.cmdCancel.PerformClick()
+                                                        Try
+                                                            script(l)
+                                                        Finally
+                                                            If l.Visible Then l.cmdCancel.PerformClick()
+                                                        End Try
                                                     End Sub))
         If byButton Then f.cmdUsers.PerformClick() Else f.mnPass.PerformClick()
     End Sub
@@ -117,7 +120,8 @@ Public Class UsersTests
     ''' The operator logs in without a password and may open no password management; the engineer
     ''' gets the setup tools but not the configuration or Zero; a wrong administrator password is
     ''' refused and leaves the user as it was, and so does Cancel; the right one (empty until changed)
-    ''' enables everything and the status bar names the user.
+    ''' enables everything and the status bar names the user. A password saved before hashing is
+    ''' compared as it is, even with a "$" in it.
     ''' </summary>
     <Fact>
     Public Sub LoginSetsTheUserOnlyWithTheRightPassword()
@@ -151,6 +155,13 @@ Public Class UsersTests
                        Login(f, Sub(l) Enter(l, l.optUser2, ""), True)
                        Assert.Equal("Administrator", f.estado.Panels(1).Text)
                        Assert.True(f.mnConfiguracion.Enabled And f.mnLoadCell.Enabled And f.cmdConf.Enabled And d.btnZero.Enabled)
+
+                       SaveSetting(Sec, "admin", "engineer", "en$1")
+                       Login(f, Sub(l) Enter(l, l.optUser1, "en$2"))
+                       Assert.Equal(P_USER.ADM, CType(user, P_USER))
+                       Assert.StartsWith("Error:", Ui.Messages(1))
+                       Login(f, Sub(l) Enter(l, l.optUser1, "en$1"))
+                       Assert.Equal("Engineer", f.estado.Panels(1).Text)
                    Finally
                        Reset(f)
                    End Try
